@@ -45,3 +45,7 @@ Public Class Encryption
     End Function
 
 End Class
+
+Public Class SelvinixCryptography
+    Inherits Encryption
+End Class

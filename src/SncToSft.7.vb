@@ -4,10 +4,8 @@ Imports System.IO
 Partial Public Class SncToSft
     Inherits System.Windows.Forms.Form
 
-    Dim decOrdSubT, decOrdIva, decOrdVtaTot, decOrdPlus,
-    decOrdClientes, decOrdPromPlus, decOrdPromClientes, decOrdPromCta As Decimal
-    Dim decCambio, decAbierto, decPropinas, decCancelado, decCorrecciones,
-    _pay91Total, _pay92Total, _pay93Total, _pay94Total, _pay95Total, _pay96Total, _pay97Total, _pay98Total, _pay99Total, decVtaAnt As Decimal
+    Dim decOrdSubT As Decimal
+    Dim decCambio As Decimal
 
     Public Sub LoadChecksPdv()
         Dim drArray As DataRow()
@@ -506,7 +504,7 @@ ALTER AUTHORIZATION ON DATABASE::" & strDbSql & " TO SA
             bolSuccess = True
 
         Catch ex As Exception
-            VarSubsFuncsPdv.WriteLog(ex.Message)
+            SaveErrLog(ex.Message)
             MsgBox(ex.Message)
             bolSuccess = False
         End Try

@@ -11,25 +11,6 @@ Module VarsSubsFuncs
 
     Public POSRArray() As String
     Public mTrailerDoc As String
-    Public dtPOSBPlus As DataTable
-    Public dtPOSBEmp As DataTable
-    Public dtPOSBTax As DataTable
-    Public dtPOSBFlashSales As DataTable
-    Public dtPOSBFlashAdjustments As DataTable
-    Public dtPOSBFlashReceipts As DataTable
-    Public dtPOSBTerminales As DataTable
-    Public dtPOSBGrupos As DataTable
-    Public dtPOSBRemotos As DataTable
-    Public dtPOSBLAN As DataTable
-    Public strPOSBTipoCambio As String
-    Public strPOSBNombreEmpresa As String
-    Public bolReadPOSB As Boolean
-    Public arrSalesDesc() As String
-    Public arrSalesPlus() As String
-    Public arrAdjustmDesc() As String
-    Public arrAdjustmPlus() As String
-    Public arrReceiptDesc() As String
-    Public arrReceiptPlus() As String
 
     Public Sub CargaPOSBArrayATabla()
 

@@ -300,8 +300,7 @@ Partial Module VarsSubsFuncs
         End Try
     End Function
 
-    Dim strUPC, strLongDesc, strPlu, strTabIva, strUnidad, strShortDes, strUPCAlt, strPrecio,
-     strDept, strInPack, strUnits, strPrice2, strPrice3, strPrice4, strPrice2Q, strPrice3Q, strPrice4Q As String
+    Dim strUPC As String
 
     Public Sub FillSKUDatatable(dt As DataTable)
 

@@ -369,7 +369,7 @@ Partial Module VarsSubsFuncs
             If rd.HasRows Then
                 While rd.Read
                     mEmailAccount = rd.ReadNullAsEmptyString(1)
-                    mEmailPassword = crypt.DecryptStr(rd.ReadNullAsEmptyString(2), "<CRYPT_KEY_HERE>")
+                    mEmailPassword = crypt.Decrypt(rd.ReadNullAsEmptyString(2), "<CRYPT_KEY_HERE>")
                     mEmailPort = rd.ReadNullAsEmptyString(3)
                     mEmailServer = rd.ReadNullAsEmptyString(4)
                     mEmailSSL = rd.ReadNullAsEmptyString(5)
@@ -397,7 +397,7 @@ Partial Module VarsSubsFuncs
             cn = New SQLiteConnection
             cmd = New SQLiteCommand
             cn = New SQLiteConnection With {
-                .ConnectionString = mStrSQLiteConnString
+                .ConnectionString = SQLiteFuncs.ConnectionStringSQLite
             }
             cn.Open()
             cmd.Connection = cn
@@ -414,7 +414,7 @@ mEmailSSL = @mEmailSSL;"
             cmd.Parameters("@mEmailAccount").Value = mEmailAccount
 
             cmd.Parameters.Add("@mEmailPassword", DbType.String)
-            cmd.Parameters("@mEmailPassword").Value = crypt.EncryptStr(mEmailPassword, "<CRYPT_KEY_HERE>")
+            cmd.Parameters("@mEmailPassword").Value = crypt.Encrypt(mEmailPassword, "<CRYPT_KEY_HERE>")
 
             cmd.Parameters.Add("@mEmailPort", DbType.String)
             cmd.Parameters("@mEmailPort").Value = mEmailPort
@@ -613,7 +613,7 @@ mEmailSSL = @mEmailSSL;"
     ''' </summary>
     Public Sub Save_EmailCardex(ByVal status As String, ByVal receptor As String, ByVal asunto As String, ByVal archivos As String)
         Try
-            Dim connectionString As String = mStrSQLiteConnString
+            Dim connectionString As String = SQLiteFuncs.ConnectionStringSQLite
             Using conexion As New SQLiteConnection(connectionString)
                 conexion.Open()
                 Dim comando As New SQLiteCommand(conexion)
@@ -642,7 +642,7 @@ mEmailSSL = @mEmailSSL;"
             sw.Write(strComp)
             sw.Close()
         Catch ex As Exception
-            WriteErrLog("SaveModFolDatFile 1 : " & ex.Message)
+            SaveErrLog("SaveModFolDatFile 1 : " & ex.Message)
         End Try
 
         ' Runs even if writing the .dat file failed. The .dat file is deleted only after it has
@@ -651,7 +651,7 @@ mEmailSSL = @mEmailSSL;"
         Try
             File.Delete(mPathRootBDBakDat + strDBDate & "_fol.dat")
         Catch ex As Exception
-            WriteErrLog("SaveModFolDatFile 2 : " & ex.Message)
+            SaveErrLog("SaveModFolDatFile 2 : " & ex.Message)
         End Try
     End Sub
 #End Region

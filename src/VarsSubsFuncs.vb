@@ -559,5 +559,36 @@ Partial Friend Module VarsSubsFuncs
         mOrdSta = GetOrdDat(strR01, 6, 5)
     End Sub
 
+    ''' <summary>
+    ''' Reads the settings of branch intSuc from HKEY_CURRENT_USER\Software\SncToSft\<branch>. A value
+    ''' that is absent keeps its default, which points at this machine.
+    ''' </summary>
+    Public Sub Read_regs(ByVal intSuc As Integer)
+        mStrSucursalId = intSuc.ToString
+        regDat = Registry.CurrentUser.OpenSubKey("Software\SncToSft")
+        regval = If(regDat Is Nothing, Nothing, regDat.OpenSubKey(mStrSucursalId.PadLeft(3, "0"c)))
+        mReadRegVer = RegValue(regDat, "Ver", regVer)
+        mStrSQLPdvSvr = RegValue(regval, "SQLPdvSvr", "localhost\sqlexpress,1433")
+        mStrSQLPdvUsr = RegValue(regval, "SQLPdvUsr", "sa")
+        mStrSQLPdvPas = RegValue(regval, "SQLPdvPas", modPswSql)
+        mStrSQLPdvDb = RegValue(regval, "SQLPdvDb", "BDPdv_Bk")
+        mStrSucName = RegValue(regval, "SucName", "Sucursal " & mStrSucursalId)
+        mStrSierraBDBakPath = RegValue(regval, "SierraBDBakPath", "C:\SierraBD\Bak\")
+        mPathRootBDBakDat = RegValue(regval, "BDBakDatPath", "C:\SierraBD\BakDat\")
+        mPathRootBin = RegValue(regval, "BinPath", "C:\SierraBD\Bin\")
+    End Sub
+
+    Private Function RegValue(key As RegistryKey, strName As String, strDefault As String) As String
+        If key Is Nothing Then Return strDefault
+        Return key.GetValue(strName, strDefault).ToString
+    End Function
+
+    Public Sub SaveSecurity(ByVal strType As String, ByVal strText As String)
+        SaveErrLog("Seguridad " & strType & ": " & strText)
+    End Sub
+
+    Public Function IsRunAsAdmin() As Boolean
+        Return New WindowsPrincipal(WindowsIdentity.GetCurrent()).IsInRole(WindowsBuiltInRole.Administrator)
+    End Function
 
 End Module

@@ -1,0 +1,3 @@
+Public Class CatPOSB
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmDates
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class NQueLayout
+    Inherits Form
+End Class

@@ -1,0 +1,3 @@
+Public Class NQueOrderQue
+    Inherits Form
+End Class

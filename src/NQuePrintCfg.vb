@@ -1,0 +1,3 @@
+Public Class NQuePrintCfg
+    Inherits Form
+End Class

@@ -130,7 +130,7 @@ Partial Public Class SncToSft
             ' The extension check ignores case; an archive is unpacked to C:\RunDir\ and a .bak
             ' with the same base name is expected there, e.g. sales.zip gives C:\RunDir\sales.bak.
             If extension.ToLower() = ".7z" Or extension.ToLower() = ".zip" Then
-                ExtractAllFrom7z(strPath, "C:\RunDir\")
+                ExtractAllFrom7z(strPath, "C:\RunDir")
                 strPath = "C:\RunDir\" & IO.Path.GetFileNameWithoutExtension(strPath) & ".bak"
             End If
 

@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Builds the program, its stand-ins and the tests, then runs the tests under Xvfb.
+set -uo pipefail
+cd "$(dirname "$0")/.."
+dotnet build tests/SncToSft.Tests.vbproj -nologo -v q || exit 1
+out=tests/bin/Debug/net48
+xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
+  "$out/SncToSft.Tests.dll" -noshadow -parallel none -xml "$out/results.xml"
+rc=$?
+python3 - "$out/results.xml" <<'PY'
+import sys, xml.etree.ElementTree as ET
+a = ET.parse(sys.argv[1]).getroot().find("assembly")
+print(f"{a.get('passed')} passed, {a.get('failed')} failed")
+PY
+exit $rc

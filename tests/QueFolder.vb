@@ -1,0 +1,45 @@
+''' <summary>
+''' A fresh working folder for one test. Under Mono the program's Windows paths, such as
+''' C:\pos\order1.que, are literal file names in the working folder, so File("C:\pos\pos-b") is
+''' where the program looks. It also turns message boxes off (mBolAuto) and sets the invariant
+''' culture. Dispose restores all of these and deletes the folder.
+''' </summary>
+Friend NotInheritable Class QueFolder
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "SncToSft." & Guid.NewGuid().ToString("N"))
+    Private ReadOnly oldCwd As String = Environment.CurrentDirectory
+    Private ReadOnly oldCurrentDir As String = Global.SncToSft.VarSubsFuncsPdv.CurrentDir
+    Private ReadOnly oldAuto As Boolean = Global.SncToSft.VarSubsFuncsPdv.mBolAuto
+    Private ReadOnly oldCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Public Sub New()
+        IO.Directory.CreateDirectory(Folder)
+        Environment.CurrentDirectory = Folder
+        Global.SncToSft.VarSubsFuncsPdv.CurrentDir = Folder
+        Global.SncToSft.VarSubsFuncsPdv.mBolAuto = True
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+    End Sub
+
+    Public Function File(name As String) As String
+        Return IO.Path.Combine(Folder, name)
+    End Function
+
+    ''' <summary>Writes the sample day as C:\pos\order1.que and its C:\pos\pos-b.</summary>
+    Public Sub WriteSampleDay()
+        QueData.WriteDay(Folder, QueData.LocalQue, QueData.SampleDate)
+        QueData.WritePosB(File(QueData.LocalPosB))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.CurrentDirectory = oldCwd
+        Global.SncToSft.VarSubsFuncsPdv.CurrentDir = oldCurrentDir
+        Global.SncToSft.VarSubsFuncsPdv.mBolAuto = oldAuto
+        Threading.Thread.CurrentThread.CurrentCulture = oldCulture
+        Try
+            IO.Directory.Delete(Folder, True)
+        Catch
+        End Try
+    End Sub
+
+End Class

@@ -104,13 +104,8 @@ Partial Class Session
         Return True
     End Function
 
-    ' Skips ALL_HEADERS.
-    Shared Function Hdr(m As Byte()) As Integer
-        Return I32(m, 0)
-    End Function
-
     Sub Rpc(m As Byte())
-        Dim p = Hdr(m), n = U16(m, p), proc As String
+        Dim p = I32(m, 0), n = U16(m, p), proc As String ' p skips ALL_HEADERS
         p += 2
         If n = &HFFFF Then proc = If(U16(m, p) = 10, "sp_executesql", "#" & U16(m, p)) : p += 2 Else proc = U.GetString(m, p, n * 2) : p += n * 2
         p += 2
@@ -136,7 +131,7 @@ Partial Class Session
 
     ' Transaction manager request: begin, commit, rollback.
     Sub Tm(m As Byte())
-        Select Case U16(m, Hdr(m))
+        Select Case U16(m, I32(m, 0))
             Case 5
                 Rollback()
                 Dbs(CurDb).Save() : TxDb = CurDb : TxSnap = File.ReadAllBytes(Dbs(CurDb).File) : TxId += 1
@@ -225,7 +220,7 @@ Partial Class Session
                         If k = 0 Then Exit Do
                         ms.Write(m, p, k) : p += k
                     Loop
-                    Return Bytes(t, ms.ToArray(), 0, 0)
+                    Return Bytes(t, ms.ToArray(), 0, CInt(ms.Length))
                 End If
                 n = U16(m, p) : p += 2
                 If n = &HFFFF Then Return DBNull.Value
@@ -241,7 +236,6 @@ Partial Class Session
     End Function
 
     Shared Function Bytes(t As Integer, m As Byte(), p As Integer, n As Integer, Optional scl As Integer = 0) As Object
-        If n = 0 AndAlso p = 0 Then n = m.Length
         Select Case t
             Case &H26, &H30, &H34, &H38, &H7F
                 Select Case n

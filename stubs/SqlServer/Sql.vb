@@ -447,6 +447,7 @@ Partial Class Session
     Sub DoRestore()
         I += 1
         If Eat("FILELISTONLY") Then
+            Need("FROM")
             Dim f = Disk()
             WithOpts()
             If Not X Then Return

@@ -1,0 +1,54 @@
+''' <summary>
+''' Jobs 3 and 4: a day read from its backup zip (through the 7-Zip stand-in) and from a remote
+''' POS server's share, through LoadOrderQue as the form calls it.
+''' </summary>
+Public Class BackupRemoteTests
+    Implements IDisposable
+
+    Private ReadOnly dir As New QueFolder()
+
+    Public Sub New()
+        ' The program starts z7za.exe from CurrentDir, as the build places it beside SncToSft.exe.
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "z7za.exe"), dir.File("z7za.exe"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        dir.Dispose()
+    End Sub
+
+    ' Writes the day's backup C:\BDrive\ZBack\BK<MMddyyyy>.ZIP holding Order1.que and POS-B.
+    Private Sub WriteBackup(day As Date)
+        Dim src As String = dir.File("zip-" & day.ToString("yyyyMMdd"))
+        IO.Directory.CreateDirectory(src)
+        QueData.WriteDay(src, "Order1.que", day)
+        QueData.WritePosB(IO.Path.Combine(src, "POS-B"))
+        IO.Compression.ZipFile.CreateFromDirectory(src, dir.File("C:\BDrive\ZBack\BK" & day.ToString("MMddyyyy") & ".ZIP"))
+    End Sub
+
+    <Fact>
+    Public Sub LoadOrderQue_BK_ReadsEachDayFromItsBackup()
+        Dim day2 As Date = QueData.SampleDate.AddDays(1)
+        WriteBackup(QueData.SampleDate)
+        WriteBackup(day2)
+        For Each d As Date In {QueData.SampleDate, day2}
+            Assert.True(VarsSubsFuncs.LoadOrderQue(1, "", True, True, d.ToString("MMddyyyy"), True, False))
+            Assert.True(VarsSubsFuncs.bolBKFile)
+            Assert.Equal(d, VarsSubsFuncs.mDatFecOrder)
+            Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
+            Assert.Equal(QueData.SubTotal, CDec(VarsSubsFuncs.dtOrderRecs.Compute("Sum(Charges)", "")))
+        Next
+        Assert.False(VarsSubsFuncs.LoadOrderQue(1, "", True, True, "01012001", True, False))
+    End Sub
+
+    <Fact>
+    Public Sub LoadOrderQue_Remote_ReadsTheServersShare()
+        QueData.WriteDay(dir.Folder, "\\POS1\c\pos\order1.que", QueData.SampleDate)
+        QueData.WritePosB(dir.File("\\POS1\c\pos\pos-b"))
+        Assert.True(VarsSubsFuncs.LoadOrderQue(1, "POS1", False, False, "01012001", True, False))
+        Assert.Equal("\\POS1\c\pos\order1.que", VarsSubsFuncs.mStrOrdSourceFile)
+        Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
+        Assert.Equal(QueData.SubTotal, CDec(VarsSubsFuncs.dtOrderRecs.Compute("Sum(Charges)", "")))
+        Assert.False(VarsSubsFuncs.LoadOrderQue(1, "POS2", False, False, "01012001", True, False))
+    End Sub
+
+End Class

@@ -437,7 +437,7 @@ Partial Public Class SncToSft
         Dim strBaseName As String
         Dim strBaseNameTmp As String
 
-        strBaseNameTmp = Path.GetFileNameWithoutExtension(strFile)
+        strBaseNameTmp = Path.GetFileNameWithoutExtension(strFile.Replace("\"c, "/"c))
 
         strBaseName = strBaseNameTmp.Split("_")(0)
 

@@ -96,10 +96,11 @@ Public Module VarSubsFuncsPdv
     End Function
 
     ''' <summary>
-    ''' Backs up BDPdv under mStrSierraBDBakPath and, with bolRestore, restores it as mStrSQLPdvDb.
+    ''' Backs up BDPdv to mStrSierraBDBakPath\BDPdv_<yyyyMMdd>.bak and, with bolRestore, restores it as
+    ''' mStrSQLPdvDb. Restore takes the database name from the file name up to its first "_".
     ''' </summary>
     Public Function DbBackup(bolRestore As Boolean, intOpt As Integer) As Boolean
-        Dim strFile As String = mStrSierraBDBakPath & "BDPdv.bak"
+        Dim strFile As String = mStrSierraBDBakPath & "BDPdv_" & Date.Today.ToString("yyyyMMdd") & ".bak"
         If Not BackupBDPdv(strFile) Then Return False
         Return Not bolRestore OrElse DbRestore(mStrSQLPdvDb, strFile)
     End Function

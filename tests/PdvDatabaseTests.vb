@@ -1,0 +1,103 @@
+''' <summary>
+''' Jobs 8 to 11 against the SQL Server stand-in: Read (LoadVtaSQL and LoadChecksPdv), Backup,
+''' Restore and RFC Restore, and the error paths of the database routines.
+''' </summary>
+Public Class PdvDatabaseTests
+    Implements IDisposable
+
+    Private ReadOnly sql As New SqlStandIn()
+
+    Public Sub New()
+        ' Two accounts and their payments in BDPdv: 150.00 + 24.00 tax, 116.00 cash and 58.00 card.
+        sql.Scalar("BDPdv", "INSERT INTO PdvCta (PdvCta_Sub, PdvCta_Iva, PdvCta_Per, PdvCta_Fol, PdvCta_Cam, PdvCta_Pro) VALUES (100, 16, 2, 5, 0, 0), (50, 8, 1, 6, 0, 0)")
+        sql.Scalar("BDPdv", "INSERT INTO PdvPag (PdvPag_Plu, PdvPag_Imp) VALUES ('91', 116), ('92', 58)")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        sql.Dispose()
+    End Sub
+
+    ' What Backup writes, a literal name in the working folder.
+    Private ReadOnly BackupFile As String = "C:\SierraBD\Bak\BDPdv_" & Date.Today.ToString("yyyyMMdd") & ".bak"
+
+    Private Shared Sub AssertPdvTotals(frm As Global.SncToSft.SncToSft)
+        Assert.Equal("2", frm.LblPdvCtas.Text)
+        Assert.Equal("150.00", frm.LblPdvSubT.Text)
+        Assert.Equal("24.00", frm.LblPdvIva.Text)
+        Assert.Equal("174.00", frm.LblPdvVtaT.Text)
+        Assert.Equal("3", frm.LblPdvClientes.Text)
+        Assert.Equal("116.00", frm.Pay91Label.Text)
+        Assert.Equal("58.00", frm.Pay92Label.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Read_Pdv_ShowsTheTablesOfBDPdv()
+        Using frm = sql.NewForm()
+            Assert.True(frm.LoadVtaSQL("BDPdv"))
+            Assert.Equal("PdvCta", VarSubsFuncsPdv.PdvCta.TableName)
+            ' Each loaded table but PdvCor gets the S column, "." on every row.
+            Assert.Equal(".", VarSubsFuncsPdv.PdvPag.Rows(0)("S"))
+            Assert.False(VarSubsFuncsPdv.PdvCor.Columns.Contains("S"))
+            frm.LoadChecksPdv()
+            AssertPdvTotals(frm)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Backup_ThenReadBK_ShowsWhatBDPdvHolds()
+        Assert.False(VarSubsFuncsPdv.CheckDatabaseExists("2", "BDPdv_Bk"))
+        Assert.True(VarSubsFuncsPdv.DbBackup(True, 1))
+        Assert.True(VarSubsFuncsPdv.CheckDatabaseExists("2", "BDPdv_Bk"))
+        Using frm = sql.NewForm()
+            Assert.True(frm.LoadVtaSQL("BDPdv_Bk"))
+            frm.LoadChecksPdv()
+            AssertPdvTotals(frm)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Restore_PutsABackupIntoTheDatabaseItsFileNames()
+        Assert.True(VarSubsFuncsPdv.DbBackup(False, 1))
+        ' The file the dialog gives: BDPdv_<date>.bak, and as RestoreDb the name up to its first "_".
+        Dim bak As String = sql.Dir.File("BDPdv_" & Date.Today.ToString("yyyyMMdd") & ".bak")
+        IO.File.Copy(BackupFile, bak)
+        sql.Scalar("BDPdv", "TRUNCATE TABLE PdvCta")
+        Assert.True(VarSubsFuncsPdv.DbRestore(IO.Path.GetFileName(bak).Split("_")(0), bak))
+        Assert.Equal(2, sql.Scalar("BDPdv", "SELECT COUNT(*) FROM PdvCta"))
+    End Sub
+
+    <Fact>
+    Public Sub RfcRestore_RestoresABakOrItsZipAsTheFirstThreeParts()
+        Assert.True(VarSubsFuncsPdv.DbBackup(False, 1))
+        Dim rfcBak As String = sql.Dir.File("PBD_20201211_122951_S_Result.bak")
+        IO.File.Copy(BackupFile, rfcBak)
+        Using frm = sql.NewForm()
+            Assert.True(frm.RestoreDBRfc(rfcBak))
+            Assert.Equal(2, sql.Scalar("PBD_20201211_122951", "SELECT COUNT(*) FROM PdvCta"))
+            ' The same inside a zip, as the RFC Restore button: extracted into C:\RunDir first.
+            Dim zip As String = sql.Dir.File("PBD_20201212_090000_S_Result.zip")
+            Using z = IO.Compression.ZipFile.Open(zip, IO.Compression.ZipArchiveMode.Create)
+                IO.Compression.ZipFileExtensions.CreateEntryFromFile(z, rfcBak, "PBD_20201212_090000_S_Result.bak")
+            End Using
+            Assert.True(VarsSubsFuncs.ExtractAllFrom7z(zip, "C:\RunDir"))
+            Assert.True(frm.RestoreDBRfc("C:\RunDir\PBD_20201212_090000_S_Result.bak"))
+            Assert.Equal(2, sql.Scalar("PBD_20201212_090000", "SELECT COUNT(*) FROM PdvCta"))
+            ' A name with fewer than five parts fails before anything is sent.
+            Assert.Throws(Of IndexOutOfRangeException)(Sub() frm.RestoreDBRfc(sql.Dir.File("PBD_2020.bak")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseRoutines_ReportUnknownDatabasesAndTablesAndAStoppedServer()
+        Assert.False(VarSubsFuncsPdv.DbRestore("BDX", "C:\SierraBD\Bak\none.bak"))
+        Assert.Contains("none.bak", VarSubsFuncsPdv.mStrSQLMsg)
+        Assert.False(VarSubsFuncsPdv.DbDettachZip("BDNone", sql.Dir.File("x.zip"), 1))
+        Dim ex = Assert.Throws(Of SqlClient.SqlException)(Function() sql.Scalar("BDPdv", "SELECT * FROM dbo.PdvNone"))
+        Assert.Contains("Invalid object name", ex.Message)
+        sql.Stop()
+        Assert.False(VarSubsFuncsPdv.CheckDatabaseExists("2", "BDPdv"))
+        Assert.False(VarSubsFuncsPdv.DbBackup(True, 1))
+        Assert.NotEmpty(VarSubsFuncsPdv.mStrSQLMsg)
+    End Sub
+
+End Class

@@ -298,6 +298,7 @@ Partial Public Class SncToSft
         BulkDbToSQL(PdvCta)
         BulkDbToSQL(PdvCdx)
         BulkDbToSQL(PdvPag)
+        BulkDbToSQL(PdvCor)
 
         Dim dtTmp As DataTable
         dtTmp = PdvPlu
@@ -305,7 +306,7 @@ Partial Public Class SncToSft
 
         UpdateDate()
 
-        ' This runs last, after all four loads and the date stamp. The zip goes into a folder
+        ' This runs last, after all five loads and the date stamp. The zip goes into a folder
         ' named by the order year.
         If Not DbDettachZip(strDbName, mStrSierraBDBakPath & mDatFecOrder.ToString("yyyy") & "\" & strDbFile & ".zip", 1) Then
             MsgBox(mStrSQLMsg)

@@ -212,6 +212,7 @@ Public Class NotasQuev3
         stpw = Stopwatch.StartNew()
         GuardaSettingsDat()
         bolReadOrder = False
+        mBolCantNeg = ChkNoNeg.Checked
 
 
         If mBolReadQue = True Then
@@ -346,7 +347,7 @@ Public Class NotasQuev3
 
             ' RowTemplate affects only rows created after it is set, which is one reason for
             ' calling this method before binding.
-            dgv1.RowTemplate.Height = 16
+            dgv1.RowTemplate.Height = dgv1.Font.Height + 4 ' Mono draws no cell text in less than the line + 4 px
             dgv1.RowTemplate.Resizable = DataGridViewTriState.False
 
             dgv1.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
@@ -1176,12 +1177,15 @@ Public Class NotasQuev3
             bolEdit = True
         End If
 
-        ' Both the grid and its RowTemplate are set, so existing rows and rows created later
-        ' agree.
+        ' The grid, its rows (bound rows copy the RowTemplate's ReadOnly) and its RowTemplate are
+        ' set, so existing rows and rows created later agree.
         DgvOrder1.ReadOnly = bolEdit
         DgvOrder1.RowTemplate.ReadOnly = bolEdit
         DgvOrder2.ReadOnly = bolEdit
         DgvOrder2.RowTemplate.ReadOnly = bolEdit
+        For Each r As DataGridViewRow In DgvOrder1.Rows.Cast(Of DataGridViewRow).Concat(DgvOrder2.Rows.Cast(Of DataGridViewRow))
+            r.ReadOnly = bolEdit
+        Next
     End Sub
 
     ''' <summary>

@@ -112,7 +112,7 @@ Public Class NPdvNotasPdv
             dgv.AdvancedCellBorderStyle.Bottom = DataGridViewAdvancedCellBorderStyle.None
             dgv.AdvancedCellBorderStyle.Top = DataGridViewAdvancedCellBorderStyle.None
             dgv.RowTemplate.ReadOnly = True
-            dgv.RowTemplate.Height = 15
+            dgv.RowTemplate.Height = dgv.Font.Height + 4 ' Mono draws no cell text in less than the line + 4 px
             dgv.RowTemplate.Resizable = DataGridViewTriState.False
             dgv.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dgv.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.EnableResizing
@@ -581,6 +581,8 @@ Public Class NPdvNotasPdv
         ' A table filled by the adapter has no name. The name is restored because LoadDTableToDGV,
         ' QueryDgv and the column formatting all key on it.
         cPdvTable.TableName = dt.TableName
+        ' The S filters and computes need the S column that LoadVtaSQL gives the tables in memory.
+        If Not cPdvTable.Columns.Contains("S") Then cPdvTable.Columns.Add(New DataColumn("S", GetType(String)) With {.DefaultValue = "."})
 
         Return cPdvTable
 
@@ -821,11 +823,10 @@ Public Class NPdvNotasPdv
 
             Dim strCombinedFilter As String = bs.Filter
 
-            If strCombinedFilter <> Nothing Or strCombinedFilter <> "" Then strCombinedFilter = " AND (" & bs.Filter & ")"
+            If (strCombinedFilter <> Nothing Or strCombinedFilter <> "") And strFilt.Trim <> "" Then strCombinedFilter = " AND (" & bs.Filter & ")"
 
             ' Double quotes are turned into single quotes because DataTable expressions delimit
-            ' strings with single quotes. If strFilt is blank while a filter is set, the
-            ' expression starts with " AND", Compute throws, and the result is 0.
+            ' strings with single quotes.
             res = bs.DataSource.Compute(strComp.Trim.Replace(Chr(34), "'"), strFilt.Trim & strCombinedFilter)
 
             ' An aggregate over no matching rows returns DBNull, reported here as 0. Any exception
@@ -986,11 +987,14 @@ Public Class NPdvNotasPdv
                     intPb1Val = 3
                     strSta = "PdvCor"
                     BgwLoad.ReportProgress(2)
-                    ' The source passed here is the empty cPdvCor created above. With the
-                    ' working-copy source, PdvCor therefore loads with no rows and no columns.
-                    cPdvCor = LoadDataFromSQL(cPdvCor).Copy
+                    cPdvCor = LoadDataFromSQL(PdvCor).Copy
                     bsPdvCor.DataSource = cPdvCor
                     bsPdvCor.Filter = Nothing
+                    For Each drPrm As DataRow In LoadDataFromSQL(New DataTable("PdvPrm")).Rows
+                        mDatFechaVta = drPrm("PdvPrm_FecVta")
+                        mPdvPrm_Iva = drPrm("PdvPrm_Iva")
+                        mPdvPrc_Iva_St = drPrm("PdvPrm_Prc_Iva_St")
+                    Next
 
                     If Not bolErrorSQL Then
                         intPb1Val = 4

@@ -133,7 +133,7 @@ Partial Class NotasQuev3
         Me.LblDgv1Count.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblDgv1Count.Location = New System.Drawing.Point(1205, 163)
         Me.LblDgv1Count.Name = "LblDgv1Count"
-        Me.LblDgv1Count.Size = New System.Drawing.Size(52, 14)
+        Me.LblDgv1Count.Size = New System.Drawing.Size(52, 17)
         Me.LblDgv1Count.TabIndex = 3
         Me.LblDgv1Count.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
@@ -151,7 +151,7 @@ Partial Class NotasQuev3
         Me.LblDgv2Count.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.LblDgv2Count.Location = New System.Drawing.Point(1205, 426)
         Me.LblDgv2Count.Name = "LblDgv2Count"
-        Me.LblDgv2Count.Size = New System.Drawing.Size(52, 14)
+        Me.LblDgv2Count.Size = New System.Drawing.Size(52, 17)
         Me.LblDgv2Count.TabIndex = 6
         Me.LblDgv2Count.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '

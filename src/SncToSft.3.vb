@@ -131,7 +131,7 @@ Partial Public Class SncToSft
             ' with the same base name is expected there, e.g. sales.zip gives C:\RunDir\sales.bak.
             If extension.ToLower() = ".7z" Or extension.ToLower() = ".zip" Then
                 ExtractAllFrom7z(strPath, "C:\RunDir")
-                strPath = "C:\RunDir\" & IO.Path.GetFileNameWithoutExtension(strPath) & ".bak"
+                strPath = "C:\RunDir\" & IO.Path.GetFileNameWithoutExtension(strPath.Replace("\"c, "/"c)) & ".bak"
             End If
 
             RestoreDBRfc(strPath)
@@ -340,6 +340,13 @@ Partial Public Class SncToSft
 
         TxbServerName.Enabled = Not ChkLocal.Checked
 
+    End Sub
+
+    ''' <summary>
+    ''' Keeps strServerName equal to the text box, so the saved settings match what was typed.
+    ''' </summary>
+    Private Sub TxbServerName_TextChanged(sender As Object, e As EventArgs) Handles TxbServerName.TextChanged
+        strServerName = TxbServerName.Text
     End Sub
 
     Private Sub CboOrder_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboOrder.SelectedIndexChanged

@@ -408,10 +408,10 @@ Partial Public Class SncToSft
         VarSubsFuncsPdv.connectionString = "Server=" & VarSubsFuncsPdv.mStrSQLPdvSvr & ";uid=" & VarSubsFuncsPdv.mStrSQLPdvUsr & ";pwd=" & VarSubsFuncsPdv.mStrSQLPdvPas & ";database=" & DbPdvName
 
         ' Fresh tables on each call, so a second load does not fill on top of the previous rows.
-        VarSubsFuncsPdv.PdvCta = New DataTable
-        VarSubsFuncsPdv.PdvCdx = New DataTable
-        VarSubsFuncsPdv.PdvPag = New DataTable
-        VarSubsFuncsPdv.PdvCor = New DataTable
+        VarSubsFuncsPdv.PdvCta = New DataTable("PdvCta")
+        VarSubsFuncsPdv.PdvCdx = New DataTable("PdvCdx")
+        VarSubsFuncsPdv.PdvPag = New DataTable("PdvPag")
+        VarSubsFuncsPdv.PdvCor = New DataTable("PdvCor")
 
         Dim query As String = "SELECT * FROM dbo.PdvCta"
 
@@ -492,11 +492,11 @@ Partial Public Class SncToSft
 
         VarSubsFuncsPdv.connectionString = "Server=" & VarSubsFuncsPdv.mStrSQLPdvSvr & ";uid=" & VarSubsFuncsPdv.mStrSQLPdvUsr & ";pwd=" & VarSubsFuncsPdv.mStrSQLPdvPas & ";database=" & "BDPdv"
 
-        VarSubsFuncsPdv.PdvCta = New DataTable
-        VarSubsFuncsPdv.PdvCdx = New DataTable
-        VarSubsFuncsPdv.PdvPag = New DataTable
-        VarSubsFuncsPdv.PdvCor = New DataTable
-        VarSubsFuncsPdv.PdvPlu = New DataTable
+        VarSubsFuncsPdv.PdvCta = New DataTable("PdvCta")
+        VarSubsFuncsPdv.PdvCdx = New DataTable("PdvCdx")
+        VarSubsFuncsPdv.PdvPag = New DataTable("PdvPag")
+        VarSubsFuncsPdv.PdvCor = New DataTable("PdvCor")
+        VarSubsFuncsPdv.PdvPlu = New DataTable("PdvPlu")
         Dim query As String = "SELECT * FROM dbo.PdvCta"
 
         Try

@@ -154,7 +154,7 @@ Partial Public Class SncToSft
                 ' Credits beyond charges plus tax are stored in PdvCta_Pro only when no change was
                 ' given. Credits of 120.00 against 90.00 plus 14.40 tax leave 15.60.
                 Dim clientProp As Decimal = CDec(dw("Credits")) - CDec(dw("Charges") + dw("Tax"))
-                If clientProp <> 0 AndAlso dw("Change") = 0 Then
+                If clientProp > 0 AndAlso dw("Change") = 0 Then
                     row("PdvCta_Pro") = clientProp
                 End If
 
@@ -290,12 +290,11 @@ Partial Public Class SncToSft
                         row("PdvCdx_Hor") = "00:00"
                     End Try
 
-                    ' The date is built as "MMdd HHmmss" with no year, so ParseExact supplies the
-                    ' current year; "0315", "1435" and "07" give "0315 143507". A malformed date
-                    ' throws here and, unlike the account pass, nothing inside this loop catches
-                    ' it.
-                    Dim strDate As String = strCont.Substring(9, 4) & " " & strCont.Substring(4, 4) & strCont.Substring(13, 2)
-                    Dim newDate As DateTime = DateTime.ParseExact(strDate, "MMdd HHmmss", Nothing)
+                    ' The date is built as "MMddyy HHmm"; "031524" and "1435" give "031524 1435".
+                    ' A malformed date throws here and, unlike the account pass, nothing inside
+                    ' this loop catches it.
+                    Dim strDate As String = strCont.Substring(9, 6) & " " & strCont.Substring(4, 4)
+                    Dim newDate As DateTime = DateTime.ParseExact(strDate, "MMddyy HHmm", Nothing)
 
                     row("PdvCdx_Fec") = newDate
                     row("PdvCdx_Pos") = strCont.Substring(16, 2)
@@ -518,8 +517,8 @@ nextxmn:
                             row("PdvCdx_Hor") = "00:00"
                         End Try
 
-                        Dim strDate As String = strCont.Substring(9, 4) & " " & strCont.Substring(4, 4) & strCont.Substring(13, 2)
-                        Dim newDate As DateTime = DateTime.ParseExact(strDate, "MMdd HHmmss", Nothing)
+                        Dim strDate As String = strCont.Substring(9, 6) & " " & strCont.Substring(4, 4)
+                        Dim newDate As DateTime = DateTime.ParseExact(strDate, "MMddyy HHmm", Nothing)
 
 
                         row("PdvCdx_Fec") = newDate
@@ -670,8 +669,8 @@ nextxmn:
                         rowPag("PdvPag_Hor") = "00:00"
                     End Try
 
-                    Dim strDatePag As String = strCont.Substring(9, 4) & " " & strCont.Substring(4, 4) & strCont.Substring(13, 2)
-                    Dim newDatePag As DateTime = DateTime.ParseExact(strDatePag, "MMdd HHmmss", Nothing)
+                    Dim strDatePag As String = strCont.Substring(9, 6) & " " & strCont.Substring(4, 4)
+                    Dim newDatePag As DateTime = DateTime.ParseExact(strDatePag, "MMddyy HHmm", Nothing)
 
                     rowPag("PdvPag_Fec") = newDatePag
                     rowPag("PdvPag_Pos") = strCont.Substring(16, 2)

@@ -20,9 +20,9 @@ Partial Public Class SncToSft
             Catch ex As Exception
                 drPdvCor.Item("PdvCor_Hor") = "00:00"
             End Try
-            ' The pattern has no year, so ParseExact fills in the current one. A bad date throws
-            ' and the whole line is skipped.
-            Fec = CDate(DateTime.ParseExact(line.Substring(9, 4) & " " & line.Substring(4, 4) & line.Substring(13, 2), "MMdd HHmmss", Nothing))
+            ' Date MMddyy at 9-14 and time HHmm at 4-7. A bad date throws and the whole line is
+            ' skipped.
+            Fec = CDate(DateTime.ParseExact(line.Substring(9, 6) & " " & line.Substring(4, 4), "MMddyy HHmm", Nothing))
             drPdvCor.Item("PdvCor_Fec") = Fec
             drPdvCor.Item("PdvCor_Pos") = line.Substring(16, 2)
             drPdvCor.Item("PdvCor_Loc") = line.Substring(110, 1)

@@ -423,7 +423,7 @@ Partial Public Class SncToSft
         If Not strSelectedFilePath = "" Then
             ' The database name is the file name up to its first underscore, e.g. "AB_X1.bak"
             ' gives "AB". A name without "_" is used whole.
-            VarSubsFuncsPdv.DbRestore(ofd.SafeFileName.Split("_")(0), strSelectedFilePath)
+            VarSubsFuncsPdv.DbRestore(Path.GetFileName(strSelectedFilePath.Replace("\"c, "/"c)).Split("_")(0), strSelectedFilePath)
         End If
 
     End Sub

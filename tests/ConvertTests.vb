@@ -259,8 +259,15 @@ Public Class ConvertTests
             Assert.Equal("0 000101 150 24 26 1 f|1 000102 55 6 0 1 0|2 000103 85 10.8 0 0 0|3 000104 0 0 0 1 0",
                          Rows(VarSubsFuncsPdv.PdvCta, "PdvCta_Con", "PdvCta_Cta", "PdvCta_Sub", "PdvCta_Iva", "PdvCta_Cam",
                               "PdvCta_StaAbi", "PdvCta_Fwd"))
-            ' The tip: what was paid over the total when no change was given. A got change, B paid 71 for 61.
-            Assert.Equal("0|10", Rows(VarSubsFuncsPdv.PdvCta.AsEnumerable().Take(2).CopyToDataTable(), "PdvCta_Pro"))
+            ' The tip: what was paid over the total when no change was given. A got change, B paid
+            ' 71 for 61, open C paid nothing yet.
+            Assert.Equal("0|10|0|0", Rows(VarSubsFuncsPdv.PdvCta, "PdvCta_Pro"))
+            ' Items of both passes, payments and corrections are dated by their line: MMddyy at
+            ' 10-15 and HHmm at 5-8.
+            Dim datLine As Date = day.Add(New TimeSpan(13, 5, 0))
+            Assert.Equal({datLine, datLine, datLine, datLine},
+                         {VarSubsFuncsPdv.PdvCdx.Rows(0)("PdvCdx_Fec"), VarSubsFuncsPdv.PdvCdx.Rows(8)("PdvCdx_Fec"),
+                          VarSubsFuncsPdv.PdvPag.Rows(0)("PdvPag_Fec"), VarSubsFuncsPdv.PdvCor.Rows(0)("PdvCor_Fec")})
             ' Every 9xxxx line counts in the tender columns, 971 and 973 in 97.
             Assert.Equal("91=174 97=15|92=71 97=5||", Payments())
             ' Items: per account the lines that are neither tenders nor corrections; a void shown

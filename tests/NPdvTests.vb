@@ -72,10 +72,14 @@ Public Class NPdvTests
             frm.TxbQryCta.Text = "PdvCta_Nope <> 0"
             frm.BtnQryRecs.PerformClick()
             Assert.Equal("1", frm.LblCountCta.Text)
-            ' Load read branch 0's settings: point them at the stand-in again.
+            ' Load read branch 0's settings: point them at the stand-in again. A Read that fails
+            ' first (BDPdv_Bk does not exist yet) leaves the viewer able to read.
             Global.SncToSft.VarSubsFuncsPdv.mStrSQLPdvSvr = svr
-            frm.CboSource.SelectedIndex = 1
-            Wait(frm)
+            Using main = sql.NewForm(), tmrAnswer = sql.AnswerDialogs("")
+                Assert.False(main.LoadVtaSQL("BDPdv_Bk"))
+                frm.CboSource.SelectedIndex = 1
+                Wait(frm)
+            End Using
             Assert.Equal("Loaded!! 2,3,1", frm.LblSta.Text & " " & Counts(frm))
             ' Compute keeps its S filter on a database's tables: account 7's subtotal.
             frm.TxbCompCta.Text = "Sum(PdvCta_Sub)"

@@ -21,11 +21,6 @@ Public Class NQueTests
         dir.Dispose()
     End Sub
 
-    ' Raises a control's Click (or a form's Load) as Windows Forms does, so the Handles clauses run.
-    Private Shared Sub Raise(target As Object, Optional name As String = "OnClick")
-        target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
-    End Sub
-
     Private Shared Function NewViewer() As Global.SncToSft.NotasQuev3
         Dim frm As New Global.SncToSft.NotasQuev3
         frm.CboOrder.Items.AddRange({"Order", "Order1"})
@@ -49,7 +44,7 @@ Public Class NQueTests
     Public Sub Viewer_LoadsTheDayAndEachButtonShowsItsPart()
         WriteDayWithOtherRecords()
         Using frm = NewViewer()
-            Raise(frm.Button1) ' Carga OrderX.Que
+            QueFolder.Raise(frm.Button1) ' Carga OrderX.Que
             Assert.Equal(4, frm.DgvOrder1.Rows.Count)
             Assert.Equal(10, frm.DgvOrder2.Rows.Count)
             Assert.Equal("Total Cerrado:       205.00", frm.LblOrdTotalCerrado.Text)
@@ -66,54 +61,54 @@ Public Class NQueTests
             Assert.Equal({Drawing.Color.Yellow, Drawing.Color.LightGreen, Drawing.Color.Yellow, Drawing.Color.LightGreen, Drawing.Color.Yellow},
                          {back(1), back(2), back(4), back(6), back(9)})
 
-            Raise(frm.BtnCuentas)
+            QueFolder.Raise(frm.BtnCuentas)
             Assert.Equal(4, frm.DgvOrder1.Rows.Count)
             Assert.Equal("Venta Total: 290.00", frm.LblOrdTotalVta.Text)
-            Raise(frm.BtnPagos)
+            QueFolder.Raise(frm.BtnPagos)
             Assert.Equal("91101,92101", Cells(frm.DgvOrder2, "PLU"))
             For Each all In {True, False}
                 frm.ChkVoids.Checked = all
-                Raise(frm.BtnCancelaciones)
+                QueFolder.Raise(frm.BtnCancelaciones)
                 Assert.Equal("00004,00008,00015", Cells(frm.DgvOrder2, "Pointer"))
             Next
             ' Registro de Ent/Sal, de Reportes and de ????: the raw records of types 2, 3 and 7.
             For Each c In {(frm.Button6, "0016"), (frm.Button5, "0017"), (frm.Button7, "0018")}
-                Raise(c.Item1)
+                QueFolder.Raise(c.Item1)
                 Assert.Equal(1, frm.DgvOrder1.Rows.Count)
                 Assert.StartsWith(c.Item2, Cells(frm.DgvOrder1, "ListQ"))
             Next
 
             ' Select and Compute on both grids; a bad expression keeps the last result.
-            Raise(frm.BtnOrderRecord)
+            QueFolder.Raise(frm.BtnOrderRecord)
             frm.TxbQryRecs.Text = "Tendered = ""1"""
-            Raise(frm.BtnQryRecs)
+            QueFolder.Raise(frm.BtnQryRecs)
             Assert.Equal("00002,00006,00014", Cells(frm.DgvOrder1, "Pointer"))
             frm.TxbCompRecs.Text = "Sum(Charges)"
-            Raise(frm.BtnCompRecs)
+            QueFolder.Raise(frm.BtnCompRecs)
             Assert.Equal("205.00", frm.TxbR1.Text)
             frm.TxbCompRecs.Text = "Sum(Charges"
-            Raise(frm.BtnCompRecs)
+            QueFolder.Raise(frm.BtnCompRecs)
             Assert.Equal("205.00", frm.TxbR1.Text)
             frm.TxbQryRecs.Text = "Nope ="
-            Raise(frm.BtnQryRecs)
+            QueFolder.Raise(frm.BtnQryRecs)
             Assert.Equal(0, frm.DgvOrder1.Rows.Count)
-            Raise(frm.BtnTransRecord)
+            QueFolder.Raise(frm.BtnTransRecord)
             frm.TxbQryTrans.Text = "Void = 'V'"
-            Raise(frm.BtnQryTrans)
+            QueFolder.Raise(frm.BtnQryTrans)
             Assert.Equal(3, frm.DgvOrder2.Rows.Count)
-            Raise(frm.BtnTransRecord)
+            QueFolder.Raise(frm.BtnTransRecord)
             frm.TxbCompTrans.Text = "Sum(Amount)"
             frm.TxbCompFiltTrans.Text = "PLU like '9%'"
-            Raise(frm.BtnCompTrans)
+            QueFolder.Raise(frm.BtnCompTrans)
             Assert.Equal("245.00", frm.TxbR2.Text)
             frm.TxbCompTrans.Text = "Sum(Nope)"
-            Raise(frm.BtnCompTrans)
+            QueFolder.Raise(frm.BtnCompTrans)
             Assert.Equal("245.00", frm.TxbR2.Text)
 
             ' DGV1ToCsv and DGV2ToCsv write CurDir() & "\DGVn.csv": a header and one line a row.
-            Raise(frm.BtnOrderRecord)
-            Raise(frm.BtnDGV1ToCSV)
-            Raise(frm.BtnDGV2ToCSV)
+            QueFolder.Raise(frm.BtnOrderRecord)
+            QueFolder.Raise(frm.BtnDGV1ToCSV)
+            QueFolder.Raise(frm.BtnDGV2ToCSV)
             For Each c In {("DGV1.csv", 5), ("DGV2.csv", 11)}
                 Dim csv As String = dir.Folder & "\" & c.Item1
                 Dim lines = File.ReadAllLines(csv)
@@ -133,7 +128,7 @@ Public Class NQueTests
 
             ' Reload POSB reads POS-B again.
             QueData.WritePosB(dir.File(QueData.LocalPosB), 10D)
-            Raise(frm.Button3)
+            QueFolder.Raise(frm.Button3)
             Assert.Equal(10D, CDec(VarsSubsFuncs.dtPOSBTax.Rows(0)("Tax")))
         End Using
     End Sub
@@ -149,7 +144,7 @@ Public Class NQueTests
         Using frm = NewViewer()
             frm.ChkBK.Checked = True
             frm.DtpOrder.Value = day
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Assert.True(VarsSubsFuncs.bolBKFile)
             Assert.Equal(4, frm.DgvOrder1.Rows.Count)
             Assert.Equal("Venta Total:       290.00", frm.LblOrdTotalVta.Text)
@@ -164,7 +159,7 @@ Public Class NQueTests
         ' former fixed 16 the cells stayed blank with every font here.
         dir.WriteSampleDay()
         Using frm = NewViewer()
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             For Each g In {frm.DgvOrder1, frm.DgvOrder2}
                 Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(g.Columns("Pointer").Index, 0, False)
                 Using bmp As New Drawing.Bitmap(g.Width, g.Height)
@@ -180,17 +175,17 @@ Public Class NQueTests
     Public Sub EditEnable_MakesTheLoadedRowsEditableAndBack()
         dir.WriteSampleDay()
         Using frm = NewViewer()
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Dim cell = Function() frm.DgvOrder1.Rows(0).Cells("Client").ReadOnly
             Assert.True(cell())
             ' Load leaves the button read-only (red); unloaded, the first click makes it so.
-            Raise(frm.btnEdit)
+            QueFolder.Raise(frm.btnEdit)
             Assert.True(cell())
-            Raise(frm.btnEdit)
+            QueFolder.Raise(frm.btnEdit)
             Assert.Equal(Drawing.Color.Green, frm.btnEdit.BackColor)
             Assert.False(cell())
             Assert.False(frm.DgvOrder2.Rows(0).Cells("Amount").ReadOnly)
-            Raise(frm.btnEdit)
+            QueFolder.Raise(frm.btnEdit)
             Assert.True(cell())
         End Using
     End Sub
@@ -206,17 +201,17 @@ Public Class NQueTests
         QueData.WritePosB(dir.File(QueData.LocalPosB))
         Using frm = NewViewer()
             Dim refund = Function() CDec(frm.DgvOrder2.Rows(2).Cells("Quantity").Value)
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Assert.Equal("12000,-12000,-100", Cells(frm.DgvOrder2, "Amount").Replace(".00", ""))
             Assert.Equal(-2D, refund())
             frm.ChkFix97.Checked = False
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Assert.Equal("12000,100,-100", Cells(frm.DgvOrder2, "Amount").Replace(".00", ""))
             frm.ChkNoNeg.Checked = False
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Assert.Equal(2D, refund())
             frm.ChkNoNeg.Checked = True
-            Raise(frm.Button1)
+            QueFolder.Raise(frm.Button1)
             Assert.Equal(-2D, refund())
         End Using
     End Sub
@@ -227,19 +222,19 @@ Public Class NQueTests
         Assert.True(VarsSubsFuncs.LoadOrderQue(1, "", True, False, "01012001", True, False))
 
         Using frm As New Global.SncToSft.NQueOrderQue
-            Raise(frm, "OnLoad")
+            QueFolder.Raise(frm, "OnLoad")
             Assert.Equal(15, frm.LstOrderQ.Items.Count)
             Assert.Equal("Registros: 15 - Punteros OK", frm.TxbChk.Text)
         End Using
         VarsSubsFuncs.listOrderQ.RemoveAt(4)
         Using frm As New Global.SncToSft.NQueOrderQue
-            Raise(frm, "OnLoad")
+            QueFolder.Raise(frm, "OnLoad")
             Assert.Equal("Registros: 14 - Error en Registro(s): 5", frm.TxbChk.Text)
             Assert.Equal(14, VarsSubsFuncs.listOrderQ.Count)
         End Using
 
         Using frm As New Global.SncToSft.CatPOSB
-            Raise(frm, "OnLoad")
+            QueFolder.Raise(frm, "OnLoad")
             Assert.Equal("Localizacion: " & QueData.Company, frm.LblNombreEmpresa.Text.TrimEnd())
             Assert.Equal("Tipo de Cambio: 17.50", frm.LblTipoCambio.Text)
             Assert.Same(VarsSubsFuncs.dtPOSBPlus, frm.DgvPOSB.DataSource)
@@ -250,7 +245,7 @@ Public Class NQueTests
         End Using
 
         Using frm As New Global.SncToSft.NQueLayout
-            Raise(frm, "OnLoad")
+            QueFolder.Raise(frm, "OnLoad")
             Assert.Equal({VarsSubsFuncs.strR01, VarsSubsFuncs.strR02, VarsSubsFuncs.strR03}, {frm.TxbR01.Text, frm.TxbR02.Text, frm.TxbR03.Text})
         End Using
 
@@ -258,10 +253,10 @@ Public Class NQueTests
         Dim prn As String = dir.File(VarsSubsFuncs.strNQuePrnFile)
         File.WriteAllLines(prn, {"EPSON", "COM1", "192.168.1.50", "9100", "9600", "N", "1", "8", "", "005"})
         Using frm As New Global.SncToSft.NQuePrintCfg
-            Raise(frm, "OnLoad")
+            QueFolder.Raise(frm, "OnLoad")
             Assert.Equal("EPSON|COM1|192.168.1.50|9100|9600|005", String.Join("|", frm.TxbPrnCfg.Text, frm.TxbPrnPort.Text, frm.TxbPrnTCPIP.Text, frm.TxbPrnTCPPort.Text, frm.TxbPrnBaud.Text, frm.TxbPrnTerminal.Text))
             frm.TxbPrnBaud.Text = "19200"
-            Raise(frm.BtnGuardar)
+            QueFolder.Raise(frm.BtnGuardar)
         End Using
         Assert.Equal({"EPSON", "COM1", "192.168.1.50", "9100", "19200", "N", "1", "8", "", "005"}, File.ReadAllLines(prn))
     End Sub

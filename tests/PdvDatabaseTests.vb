@@ -58,11 +58,12 @@ Public Class PdvDatabaseTests
     <Fact>
     Public Sub Restore_PutsABackupIntoTheDatabaseItsFileNames()
         Assert.True(VarSubsFuncsPdv.DbBackup(False, 1))
-        ' The file the dialog gives: BDPdv_<date>.bak, and as RestoreDb the name up to its first "_".
-        Dim bak As String = sql.Dir.File("BDPdv_" & Date.Today.ToString("yyyyMMdd") & ".bak")
-        IO.File.Copy(BackupFile, bak)
         sql.Scalar("BDPdv", "TRUNCATE TABLE PdvCta")
-        Assert.True(VarSubsFuncsPdv.DbRestore(IO.Path.GetFileName(bak).Split("_")(0), bak))
+        ' The dialog is answered with the file Backup wrote: BDPdv_<date>.bak goes into BDPdv, the
+        ' name up to its first "_".
+        Using frm = sql.NewForm(), tmrAnswer = sql.AnswerDialogs(BackupFile)
+            frm.RestoreDb()
+        End Using
         Assert.Equal(2, sql.Scalar("BDPdv", "SELECT COUNT(*) FROM PdvCta"))
     End Sub
 
@@ -74,14 +75,16 @@ Public Class PdvDatabaseTests
         Using frm = sql.NewForm()
             Assert.True(frm.RestoreDBRfc(rfcBak))
             Assert.Equal(2, sql.Scalar("PBD_20201211_122951", "SELECT COUNT(*) FROM PdvCta"))
-            ' The same inside a zip, as the RFC Restore button: extracted into C:\RunDir first.
-            Dim zip As String = sql.Dir.File("PBD_20201212_090000_S_Result.zip")
-            Using z = IO.Compression.ZipFile.Open(zip, IO.Compression.ZipArchiveMode.Create)
-                IO.Compression.ZipFileExtensions.CreateEntryFromFile(z, rfcBak, "PBD_20201212_090000_S_Result.bak")
+            ' The same inside a zip under the program's folder, as the RFC Restore button:
+            ' extracted into C:\RunDir first.
+            Dim strZip As String = "C:\SierraBD\SncActBk\202012\PBD_20201214_100000_S_Result.zip"
+            Using z = IO.Compression.ZipFile.Open(sql.Dir.File(strZip), IO.Compression.ZipArchiveMode.Create)
+                IO.Compression.ZipFileExtensions.CreateEntryFromFile(z, rfcBak, "PBD_20201214_100000_S_Result.bak")
             End Using
-            Assert.True(VarsSubsFuncs.ExtractAllFrom7z(zip, "C:\RunDir"))
-            Assert.True(frm.RestoreDBRfc("C:\RunDir\PBD_20201212_090000_S_Result.bak"))
-            Assert.Equal(2, sql.Scalar("PBD_20201212_090000", "SELECT COUNT(*) FROM PdvCta"))
+            Using tmrAnswer = sql.AnswerDialogs(strZip)
+                QueFolder.Raise(frm.Button1)
+            End Using
+            Assert.Equal(2, sql.Scalar("PBD_20201214_100000", "SELECT COUNT(*) FROM PdvCta"))
             ' A name with fewer than five parts fails before anything is sent.
             Assert.Throws(Of IndexOutOfRangeException)(Sub() frm.RestoreDBRfc(sql.Dir.File("PBD_2020.bak")))
         End Using

@@ -31,6 +31,11 @@ Friend NotInheritable Class QueFolder
         QueData.WritePosB(File(QueData.LocalPosB))
     End Sub
 
+    ''' <summary>Raises a control's Click (or a form's Load) as Windows Forms does, so the Handles clauses run.</summary>
+    Public Shared Sub Raise(target As Object, Optional name As String = "OnClick")
+        target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = oldCwd
         Global.SncToSft.VarSubsFuncsPdv.CurrentDir = oldCurrentDir

@@ -50,7 +50,9 @@ Module Server
         Dim d As New Db With {.Name = n, .Ds = New DataSet}
         f = If(f, d.File)
         If Not File.Exists(f) Then Return Nothing
-        d.Ds.ReadXml(f, XmlReadMode.ReadSchema)
+        Using fs As New FileStream(f, FileMode.Open, FileAccess.Read)
+            d.Ds.ReadXml(fs, XmlReadMode.ReadSchema)
+        End Using
         Return d
     End Function
 

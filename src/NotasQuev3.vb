@@ -1183,8 +1183,11 @@ Public Class NotasQuev3
         DgvOrder1.RowTemplate.ReadOnly = bolEdit
         DgvOrder2.ReadOnly = bolEdit
         DgvOrder2.RowTemplate.ReadOnly = bolEdit
-        For Each r As DataGridViewRow In DgvOrder1.Rows.Cast(Of DataGridViewRow).Concat(DgvOrder2.Rows.Cast(Of DataGridViewRow))
-            r.ReadOnly = bolEdit
+        For i = 0 To DgvOrder1.Rows.Count - 1 Step 1
+            DgvOrder1.Rows(i).ReadOnly = bolEdit
+        Next
+        For i = 0 To DgvOrder2.Rows.Count - 1 Step 1
+            DgvOrder2.Rows(i).ReadOnly = bolEdit
         Next
     End Sub
 

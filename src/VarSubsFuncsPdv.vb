@@ -63,7 +63,6 @@ Public Module VarSubsFuncsPdv
             Using conn As New SqlConnection(SqlConnString("master"))
                 conn.Open()
                 Using cmd As New SqlCommand(strSql, conn)
-                    cmd.CommandTimeout = 0
                     cmd.Parameters.AddRange(prms)
                     cmd.ExecuteNonQuery()
                 End Using

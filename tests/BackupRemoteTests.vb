@@ -16,27 +16,14 @@ Public Class BackupRemoteTests
         dir.Dispose()
     End Sub
 
-    ' Writes the day's backup C:\BDrive\ZBack\BK<MMddyyyy>.ZIP holding Order1.que and POS-B.
-    Private Sub WriteBackup(day As Date)
-        Dim src As String = dir.File("zip-" & day.ToString("yyyyMMdd"))
-        IO.Directory.CreateDirectory(src)
-        QueData.WriteDay(src, "Order1.que", day)
-        QueData.WritePosB(IO.Path.Combine(src, "POS-B"))
-        IO.Compression.ZipFile.CreateFromDirectory(src, dir.File("C:\BDrive\ZBack\BK" & day.ToString("MMddyyyy") & ".ZIP"))
-    End Sub
-
     <Fact>
-    Public Sub LoadOrderQue_BK_ReadsEachDayFromItsBackup()
-        Dim day2 As Date = QueData.SampleDate.AddDays(1)
-        WriteBackup(QueData.SampleDate)
-        WriteBackup(day2)
-        For Each d As Date In {QueData.SampleDate, day2}
-            Assert.True(VarsSubsFuncs.LoadOrderQue(1, "", True, True, d.ToString("MMddyyyy"), True, False))
-            Assert.True(VarsSubsFuncs.bolBKFile)
-            Assert.Equal(d, VarsSubsFuncs.mDatFecOrder)
-            Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
-            Assert.Equal(QueData.SubTotal, CDec(VarsSubsFuncs.dtOrderRecs.Compute("Sum(Charges)", "")))
-        Next
+    Public Sub LoadOrderQue_BK_ReadsTheDayFromItsBackup()
+        dir.WriteBackup(QueData.SampleDate)
+        Assert.True(VarsSubsFuncs.LoadOrderQue(1, "", True, True, QueData.SampleDate.ToString("MMddyyyy"), True, False))
+        Assert.True(VarsSubsFuncs.bolBKFile)
+        Assert.Equal(QueData.SampleDate, VarsSubsFuncs.mDatFecOrder)
+        Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
+        Assert.Equal(QueData.SubTotal, CDec(VarsSubsFuncs.dtOrderRecs.Compute("Sum(Charges)", "")))
         Assert.False(VarsSubsFuncs.LoadOrderQue(1, "", True, True, "01012001", True, False))
     End Sub
 

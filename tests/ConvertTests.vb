@@ -36,30 +36,10 @@ Public Class ConvertTests
         Return frm
     End Function
 
-    ' Raises a control's Click as Windows Forms does (the form is not shown, so PerformClick would not).
-    Private Shared Sub Click(c As Control)
-        c.GetType().GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
-                              Nothing, {GetType(EventArgs)}, Nothing).Invoke(c, {EventArgs.Empty})
-    End Sub
-
-    ' Pumps messages until done, so the workers' ProgressChanged and RunWorkerCompleted run.
-    Private Shared Sub WaitFor(done As Func(Of Boolean))
-        Dim sw = Stopwatch.StartNew()
-        While Not done()
-            Assert.True(sw.Elapsed.TotalSeconds < 60, "timed out")
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     Private Shared Sub Convert(frm As Global.SncToSft.SncToSft)
         frm.SBaseToSQL()
-        WaitFor(Function() Not frm.BgwQueToSQL.IsBusy AndAlso frm.BtnConvert.Enabled)
+        QueFolder.WaitFor(Function() Not frm.BgwQueToSQL.IsBusy AndAlso frm.BtnConvert.Enabled)
     End Sub
-
-    Private Shared Function Num(l As Label) As Decimal
-        Return Decimal.Parse(l.Text, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
-    End Function
 
     ' Each row as its columns' values joined by spaces (decimals without trailing zeros), rows by "|".
     Private Shared Function Rows(t As DataTable, ParamArray cols() As String) As String
@@ -97,20 +77,20 @@ Public Class ConvertTests
             Assert.Equal(4, db.Tables("PdvCta").Rows.Count)
             Assert.Equal(day, CDate(db.Tables("PdvPrm").Rows(0)("PdvPrm_FecVta")))
             ' Info Pdv: the day's totals, from the tables Convert filled.
-            Assert.Equal(QueData.Checks, Num(frm.LblPdvCtas))
-            Assert.Equal(QueData.SubTotal, Num(frm.LblPdvSubT))
-            Assert.Equal(QueData.Iva, Num(frm.LblPdvIva))
-            Assert.Equal(QueData.Total, Num(frm.LblPdvVtaT))
+            Assert.Equal(QueData.Checks, QueFolder.Num(frm.LblPdvCtas))
+            Assert.Equal(QueData.SubTotal, QueFolder.Num(frm.LblPdvSubT))
+            Assert.Equal(QueData.Iva, QueFolder.Num(frm.LblPdvIva))
+            Assert.Equal(QueData.Total, QueFolder.Num(frm.LblPdvVtaT))
             ' Guests of all four accounts, open C's 4 included: 2 + 3 + 4 + 1.
-            Assert.Equal(10D, Num(frm.LblPdvClientes))
-            Assert.Equal(QueData.Items, Num(frm.LblPdvPlus))
-            Assert.Equal(QueData.Change, Num(frm.LblPdvCambio))
-            Assert.Equal(QueData.Open, Num(frm.LblPdvAbierto))
-            Assert.Equal(QueData.Cancelled, Num(frm.LblPdvCancel))
-            Assert.Equal(QueData.Corrections, Num(frm.LblPdvCorrec))
-            Assert.Equal(QueData.Pay91, Num(frm.Pay91Label))
-            Assert.Equal(QueData.Pay92, Num(frm.Pay92Label))
-            Assert.Equal(QueData.Pay91 + QueData.Change, Num(frm.CashPaymentLabel))
+            Assert.Equal(10D, QueFolder.Num(frm.LblPdvClientes))
+            Assert.Equal(QueData.Items, QueFolder.Num(frm.LblPdvPlus))
+            Assert.Equal(QueData.Change, QueFolder.Num(frm.LblPdvCambio))
+            Assert.Equal(QueData.Open, QueFolder.Num(frm.LblPdvAbierto))
+            Assert.Equal(QueData.Cancelled, QueFolder.Num(frm.LblPdvCancel))
+            Assert.Equal(QueData.Corrections, QueFolder.Num(frm.LblPdvCorrec))
+            Assert.Equal(QueData.Pay91, QueFolder.Num(frm.Pay91Label))
+            Assert.Equal(QueData.Pay92, QueFolder.Num(frm.Pay92Label))
+            Assert.Equal(QueData.Pay91 + QueData.Change, QueFolder.Num(frm.CashPaymentLabel))
             ' Accounts A to D: A paid its 174.00 in cash (91), B 61.00 + 10.00 tip by card (92).
             Dim expected = $"91={QueData.Pay91:0.##}|92={QueData.Pay92:0.##}||"
             Assert.Equal(expected, Payments())
@@ -146,22 +126,13 @@ Public Class ConvertTests
             Assert.Equal(4, VarSubsFuncsPdv.PdvCta.Rows.Count)
             Assert.Equal(0, sql.Scalar(DbName(day), "SELECT COUNT(*) FROM PdvCta"))
             Assert.False(IO.File.Exists(ZipOf(day)))
-            Click(frm.BtnSave)
-            WaitFor(Function() Not frm.BgwSave.IsBusy AndAlso frm.BtnConvert.Enabled)
+            QueFolder.Raise(frm.BtnSave)
+            QueFolder.WaitFor(Function() Not frm.BgwSave.IsBusy AndAlso frm.BtnConvert.Enabled)
             Assert.False(VarSubsFuncsPdv.CheckDatabaseExists("2", DbName(day)))
             Assert.Equal(4, ZippedDb(day).Tables("PdvCta").Rows.Count)
             ' The corrections of A and D are saved too.
             Assert.Equal(2, ZippedDb(day).Tables("PdvCor").Rows.Count)
         End Using
-    End Sub
-
-    ' Writes the day's backup C:\BDrive\ZBack\BK<MMddyyyy>.ZIP holding Order1.que and POS-B.
-    Private Sub WriteBackup(d As Date)
-        Dim src As String = sql.Dir.File("zip-" & d.ToString("yyyyMMdd"))
-        IO.Directory.CreateDirectory(src)
-        QueData.WriteDay(src, "Order1.que", d)
-        QueData.WritePosB(IO.Path.Combine(src, "POS-B"))
-        IO.Compression.ZipFile.CreateFromDirectory(src, sql.Dir.File("C:\BDrive\ZBack\BK" & d.ToString("MMddyyyy") & ".ZIP"))
     End Sub
 
     ' Starts a timer that, once act returns True, stops; the dialog and the range run meanwhile.
@@ -187,7 +158,7 @@ Public Class ConvertTests
     <Fact>
     Public Sub RangoFechas_ConvertsEachDayOfTheRangeFromItsBackup()
         Dim days = {day, day.AddDays(1), day.AddDays(2)}
-        For Each d In days : WriteBackup(d) : Next
+        For Each d In days : sql.Dir.WriteBackup(d) : Next
         Using frm = NewForm(bk:=True)
             Using Every10ms(AnswerDates(days(0), days(2), ok:=False))
                 frm.RangoFechas()
@@ -208,7 +179,7 @@ Public Class ConvertTests
     <Fact>
     Public Sub RangoFechas_C_StopsAfterTheDayInProgress()
         Dim days = {day, day.AddDays(1), day.AddDays(2)}
-        For Each d In days : WriteBackup(d) : Next
+        For Each d In days : sql.Dir.WriteBackup(d) : Next
         Using frm = NewForm(bk:=True)
             Dim answer = AnswerDates(days(0), days(2))
             Dim answered As Boolean = False
@@ -220,7 +191,7 @@ Public Class ConvertTests
                                 If Not answered Then answered = answer() : Return False
                                 If frm.DtpOrder.Value.Date <> days(0) OrElse Not frm.BgwQueToSQL.IsBusy OrElse
                                    Not loadedSteps.Contains(frm.LblStep.Text) Then Return False
-                                Click(frm.Button3)
+                                QueFolder.Raise(frm.Button3)
                                 Return True
                             End Function)
                 frm.RangoFechas()

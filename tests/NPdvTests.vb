@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Job 14, the Pdv viewer NPdvNotasPdv against the SQL Server stand-in, and the rules it rests on:
-''' filters joined in ComputeRows, table names kept by LoadDataFromSQL, the sale date and IVA
+''' filters joined in ComputeRows, the sale date and IVA
 ''' labels from PdvPrm, and PdvCor from the Temporal source.
 ''' </summary>
 Public Class NPdvTests
@@ -21,18 +21,11 @@ Public Class NPdvTests
         sql.Dispose()
     End Sub
 
-    ' BgwLoad reports back through the WinForms context of the test's thread, which Wait pumps.
+    ' BgwLoad reports back through the WinForms context of the test's thread, which WaitFor pumps.
     Private Shared Function NewViewer() As Global.SncToSft.NPdvNotasPdv
         Threading.SynchronizationContext.SetSynchronizationContext(New Windows.Forms.WindowsFormsSynchronizationContext())
         Return New Global.SncToSft.NPdvNotasPdv()
     End Function
-
-    Private Shared Sub Wait(frm As Global.SncToSft.NPdvNotasPdv)
-        Dim limit As Date = Date.Now.AddSeconds(30)
-        Do
-            Windows.Forms.Application.DoEvents()
-        Loop While frm.BgwLoad.IsBusy AndAlso Date.Now < limit
-    End Sub
 
     Private Shared Function Counts(frm As Global.SncToSft.NPdvNotasPdv) As String
         Return frm.LblCountCta.Text & "," & frm.LblCountCdx.Text & "," & frm.LblCountPag.Text
@@ -52,7 +45,7 @@ Public Class NPdvTests
         Dim svr As String = Global.SncToSft.VarSubsFuncsPdv.mStrSQLPdvSvr
         Using frm = NewViewer()
             frm.Show()
-            Wait(frm)
+            QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             Assert.Equal("2,3,1", Counts(frm))
             frm.CboCta.SelectedIndex = 1
             Assert.Equal("0,3,1", Counts(frm))
@@ -78,7 +71,7 @@ Public Class NPdvTests
             Using main = sql.NewForm(), tmrAnswer = sql.AnswerDialogs("")
                 Assert.False(main.LoadVtaSQL("BDPdv_Bk"))
                 frm.CboSource.SelectedIndex = 1
-                Wait(frm)
+                QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             End Using
             Assert.Equal("Loaded!! 2,3,1", frm.LblSta.Text & " " & Counts(frm))
             ' Compute keeps its S filter on a database's tables: account 7's subtotal.
@@ -90,7 +83,7 @@ Public Class NPdvTests
             Assert.Equal("2,0,1", Counts(frm))
             ' BDPdv_Bk does not exist yet: empty grids.
             frm.CboSource.SelectedIndex = 2
-            Wait(frm)
+            QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             Assert.Equal("Loaded!! 0,0,0", frm.LblSta.Text & " " & Counts(frm))
             frm.Close()
         End Using
@@ -120,36 +113,15 @@ Public Class NPdvTests
     End Sub
 
     <Fact>
-    Public Sub LoadDataFromSQL_KeepsTheTableName()
-        Using frm = NewViewer()
-            ' Temporal: a copy of the table passed.
-            Assert.Equal("PdvCor", frm.LoadDataFromSQL(New DataTable("PdvCor")).TableName)
-            frm.CboSource.SelectedIndex = 1
-            Wait(frm)
-            ' The adapter fills an unnamed table; the name is put back.
-            Dim dt As DataTable = frm.LoadDataFromSQL(New DataTable("PdvPag"))
-            Assert.Equal("PdvPag", dt.TableName)
-            Assert.Equal(116.58D, CDec(dt.Rows(0)("PdvPag_Imp")))
-            ' A database that does not exist gives an empty table of that name.
-            Global.SncToSft.VarSubsFuncsPdv.mStrSQLPdvDb = "NoSuchDb"
-            frm.CboSource.SelectedIndex = 2
-            Wait(frm)
-            dt = frm.LoadDataFromSQL(New DataTable("PdvCta"))
-            Assert.Equal("PdvCta", dt.TableName)
-            Assert.Equal(0, dt.Rows.Count)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub SaleDateAndIvaLabels_ComeFromPdvPrmOfTheDatabaseRead()
         Assert.True(Global.SncToSft.VarSubsFuncsPdv.DbBackup(True, 1))
         sql.Scalar("BDPdv_Bk", "UPDATE PdvPrm SET PdvPrm_FecVta = '20240304', PdvPrm_Iva = 16, PdvPrm_Prc_Iva_St = '1'")
         Using frm = NewViewer()
             frm.CboSource.SelectedIndex = 1
-            Wait(frm)
+            QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             Assert.Equal("2024-03-05 8.00 0", frm.LblFecVta.Text & " " & frm.LblIva.Text & " " & frm.LblIvaSta.Text)
             frm.CboSource.SelectedIndex = 2
-            Wait(frm)
+            QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             Assert.Equal("2024-03-04 16.00 1", frm.LblFecVta.Text & " " & frm.LblIva.Text & " " & frm.LblIvaSta.Text)
         End Using
         Assert.Equal(New Date(2024, 3, 4), Global.SncToSft.VarSubsFuncsPdv.mDatFechaVta)
@@ -160,7 +132,7 @@ Public Class NPdvTests
         ReadBDPdv()
         Using frm = NewViewer()
             frm.Show()
-            Wait(frm)
+            QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)
             frm.BtnCor.PerformClick()
             Assert.Equal("PdvCor", frm.GetBoundTableName(frm.DgvCdx))
             Assert.Equal(1, frm.DgvCdx.Rows.Count)

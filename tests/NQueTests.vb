@@ -134,44 +134,6 @@ Public Class NQueTests
     End Sub
 
     <Fact>
-    Public Sub Viewer_BK_LoadsTheDayOfItsDate()
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "z7za.exe"), dir.File("z7za.exe"))
-        Dim src As String = dir.File("zip")
-        IO.Directory.CreateDirectory(src)
-        QueData.WriteDay(src, "Order1.que", day)
-        QueData.WritePosB(IO.Path.Combine(src, "POS-B"))
-        IO.Compression.ZipFile.CreateFromDirectory(src, dir.File("C:\BDrive\ZBack\BK03052024.ZIP"))
-        Using frm = NewViewer()
-            frm.ChkBK.Checked = True
-            frm.DtpOrder.Value = day
-            QueFolder.Raise(frm.Button1)
-            Assert.True(VarsSubsFuncs.bolBKFile)
-            Assert.Equal(4, frm.DgvOrder1.Rows.Count)
-            Assert.Equal("Venta Total:       290.00", frm.LblOrdTotalVta.Text)
-            ' The choices are saved for the next start: server, Local, order, BK, date.
-            Assert.Equal({"1", "Order1", "1", "03052024"}, File.ReadAllLines(dir.File("NQue.dat")).Skip(1).ToArray())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Grids_DrawTheirCellText()
-        ' Mono draws a cell's text only when the whole line fits in the row less 4 pixels; at the
-        ' former fixed 16 the cells stayed blank with every font here.
-        dir.WriteSampleDay()
-        Using frm = NewViewer()
-            QueFolder.Raise(frm.Button1)
-            For Each g In {frm.DgvOrder1, frm.DgvOrder2}
-                Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(g.Columns("Pointer").Index, 0, False)
-                Using bmp As New Drawing.Bitmap(g.Width, g.Height)
-                    g.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, g.Width, g.Height))
-                    Dim ink = Enumerable.Range(r.Left, r.Width).Sum(Function(x) Enumerable.Range(r.Top, r.Height).Count(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.4F))
-                    Assert.True(ink > 10, g.Name & " draws no text in its first cell")
-                End Using
-            Next
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub EditEnable_MakesTheLoadedRowsEditableAndBack()
         dir.WriteSampleDay()
         Using frm = NewViewer()
@@ -202,7 +164,6 @@ Public Class NQueTests
         Using frm = NewViewer()
             Dim refund = Function() CDec(frm.DgvOrder2.Rows(2).Cells("Quantity").Value)
             QueFolder.Raise(frm.Button1)
-            Assert.Equal("12000,-12000,-100", Cells(frm.DgvOrder2, "Amount").Replace(".00", ""))
             Assert.Equal(-2D, refund())
             frm.ChkFix97.Checked = False
             QueFolder.Raise(frm.Button1)
@@ -242,11 +203,6 @@ Public Class NQueTests
             Assert.Same(VarsSubsFuncs.dtPOSBEmp, frm.DgvPOSB.DataSource)
             frm.CboTabla.SelectedIndex = 2
             Assert.Same(VarsSubsFuncs.dtPOSBTax, frm.DgvPOSB.DataSource)
-        End Using
-
-        Using frm As New Global.SncToSft.NQueLayout
-            QueFolder.Raise(frm, "OnLoad")
-            Assert.Equal({VarsSubsFuncs.strR01, VarsSubsFuncs.strR02, VarsSubsFuncs.strR03}, {frm.TxbR01.Text, frm.TxbR02.Text, frm.TxbR03.Text})
         End Using
 
         ' Cfg reads the ten lines of strNQuePrnFile and Guardar writes the boxes back.

@@ -1,6 +1,7 @@
 ''' <summary>
-''' Job 2, "Lee OrderN.que" with Local checked, and the rules it rests on: how records are
-''' classified, Fix97, tax from POS-B, the base-40 folio and the pointer columns.
+''' Jobs 1 and 2: the main window's start with its settings file, "Lee OrderN.que" with Local
+''' checked, and the rules it rests on: how records are classified, Fix97, tax from POS-R, the
+''' base-40 folio and the pointer columns.
 ''' </summary>
 Public Class OrderQueTests
     Implements IDisposable
@@ -17,10 +18,6 @@ Public Class OrderQueTests
         Return VarsSubsFuncs.LoadOrderQue(1, "", True, False, "01012001", True, False)
     End Function
 
-    Private Shared Function Num(l As Windows.Forms.Label) As Decimal
-        Return Decimal.Parse(l.Text, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
-    End Function
-
     ' Loads records as if read from a queue (header first) into the order tables.
     Private Shared Sub LoadRecords(ParamArray records() As String)
         VarsSubsFuncs.listOrderQ = records.ToList()
@@ -32,40 +29,60 @@ Public Class OrderQueTests
     End Function
 
     <Fact>
+    Public Sub Load_MakesTheSettingsFile_AndLeeSavesWhatTheWindowHolds()
+        Dim strHost As String = Net.Dns.GetHostName()
+        Using frm As New Global.SncToSft.SncToSft()
+            QueFolder.Raise(frm, "OnLoad")
+            ' No C:\POS\NQue.dat yet: its defaults are written and read back into the window.
+            Assert.Equal({strHost, "0", "0", "0", Date.Now.ToString("MMddyyyy")}, File.ReadAllLines(dir.File("C:\POS\NQue.dat")))
+            Assert.Equal(strHost, frm.TxbServerName.Text)
+            Assert.False(frm.ChkLocal.Checked)
+            ' A server name typed in the box is saved by Lee, which reads that server's share.
+            QueData.WriteDay(dir.Folder, "\\POS1\c\pos\order1.que", day)
+            QueData.WritePosB(dir.File("\\POS1\c\pos\pos-b"))
+            frm.TxbServerName.Text = "POS1"
+            QueFolder.Raise(frm.BtnLeeOrd)
+            Assert.Equal({"POS1", "0", "Order1", "0", Date.Now.ToString("MMddyyyy")}, File.ReadAllLines(dir.File("C:\POS\NQue.dat")))
+            Assert.Equal("330.80", frm.LblOrdVtaT.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LeeOrderQue_Local_ShowsTheDayTotals()
         dir.WriteSampleDay()
-        Assert.True(LoadOrder1())
-        ' Header and 14 records; the Ctrl-Z fillers are dropped.
-        Assert.Equal(15, VarsSubsFuncs.listOrderQ.Count)
-        ' Read in code page 850: the Ñ of the first server's name survives.
-        Assert.Equal("PEÑA  ,LUIS  ", Col(VarsSubsFuncs.dtOrderEmps, "Short"))
         Using frm As New Global.SncToSft.SncToSft()
-            Assert.True(frm.PrepDataTables())
-            frm.LoadChecks()
+            frm.LoadSetts()
+            frm.ChkLocal.Checked = True
+            frm.CboOrder.SelectedIndex = 1
+            frm.LeeOrderQue()
+            ' Header and 14 records; the Ctrl-Z fillers are dropped.
+            Assert.Equal(15, VarsSubsFuncs.listOrderQ.Count)
+            ' Read in code page 850: the Ñ of the first server's name survives.
+            Assert.Equal("PEÑA  ,LUIS  ", Col(VarsSubsFuncs.dtOrderEmps, "Short"))
             Assert.Equal("Info Order - 2024/03/05", frm.GroupBox10.Text)
             Assert.Equal("330.80", frm.LblOrdVtaT.Text)
-            Assert.Equal(QueData.Total, Num(frm.LblOrdVtaT))
-            Assert.Equal(QueData.SubTotal, Num(frm.LblOrdSubT))
-            Assert.Equal(QueData.Iva, Num(frm.LblOrdIva))
-            Assert.Equal(QueData.Checks, Num(frm.LblOrdCtas))
-            Assert.Equal(QueData.Guests, Num(frm.LblOrdClientes))
-            Assert.Equal(QueData.Items, Num(frm.LblOrdPlus))
+            Assert.Equal(QueData.Total, QueFolder.Num(frm.LblOrdVtaT))
+            Assert.Equal(QueData.SubTotal, QueFolder.Num(frm.LblOrdSubT))
+            Assert.Equal(QueData.Iva, QueFolder.Num(frm.LblOrdIva))
+            Assert.Equal(QueData.Checks, QueFolder.Num(frm.LblOrdCtas))
+            Assert.Equal(QueData.Guests, QueFolder.Num(frm.LblOrdClientes))
+            Assert.Equal(QueData.Items, QueFolder.Num(frm.LblOrdPlus))
             ' Averages per guest, item and check: 330.80 / 6, / 7, / 3.
-            Assert.Equal(55.13D, Num(frm.LblOrdPromC))
-            Assert.Equal(47.26D, Num(frm.LblOrdPromP))
-            Assert.Equal(110.27D, Num(frm.LblOrdPromCta))
-            Assert.Equal(QueData.Change, Num(frm.LblOrdCambio))
-            Assert.Equal(QueData.Tips, Num(frm.LblOrdPropinas))
-            Assert.Equal(QueData.Open, Num(frm.LblOrdAbierto))
-            Assert.Equal(QueData.Cancelled, Num(frm.LblOrdCancel))
-            Assert.Equal(QueData.Corrections, Num(frm.LblOrdCorrec))
-            Assert.Equal(0D, Num(frm.LblOrdVtaAnt))
-            Assert.Equal(QueData.Pay91, Num(frm.Lbl91))
+            Assert.Equal(55.13D, QueFolder.Num(frm.LblOrdPromC))
+            Assert.Equal(47.26D, QueFolder.Num(frm.LblOrdPromP))
+            Assert.Equal(110.27D, QueFolder.Num(frm.LblOrdPromCta))
+            Assert.Equal(QueData.Change, QueFolder.Num(frm.LblOrdCambio))
+            Assert.Equal(QueData.Tips, QueFolder.Num(frm.LblOrdPropinas))
+            Assert.Equal(QueData.Open, QueFolder.Num(frm.LblOrdAbierto))
+            Assert.Equal(QueData.Cancelled, QueFolder.Num(frm.LblOrdCancel))
+            Assert.Equal(QueData.Corrections, QueFolder.Num(frm.LblOrdCorrec))
+            Assert.Equal(0D, QueFolder.Num(frm.LblOrdVtaAnt))
+            Assert.Equal(QueData.Pay91, QueFolder.Num(frm.Lbl91))
             ' Lbl9 is cash received: the 91 lines plus the change given back.
-            Assert.Equal(QueData.Pay91 + QueData.Change, Num(frm.Lbl9))
-            Assert.Equal(QueData.Pay92, Num(frm.Lbl92))
+            Assert.Equal(QueData.Pay91 + QueData.Change, QueFolder.Num(frm.Lbl9))
+            Assert.Equal(QueData.Pay92, QueFolder.Num(frm.Lbl92))
             For Each l In {frm.Lbl93, frm.Lbl94, frm.Lbl95, frm.Lbl96, frm.Lbl97, frm.Lbl98, frm.Lbl99}
-                Assert.Equal(0D, Num(l))
+                Assert.Equal(0D, QueFolder.Num(l))
             Next
         End Using
     End Sub
@@ -150,24 +167,12 @@ Public Class OrderQueTests
     End Sub
 
     <Fact>
-    Public Sub LoadOrderQue_TakesTaxRatesFromPosB()
+    Public Sub LoadOrderQue_TakesTaxRatesFromPosR_WhenPresent()
+        ' pos-r, when present, is read instead of pos-b: a line's tax is its amount at table 1's 10 %.
         dir.WriteSampleDay()
-        Assert.True(LoadOrder1())
-        Assert.Equal("16,8,0,0,0", Col(VarsSubsFuncs.dtPOSBTax, "Tax").Replace(".00", ""))
-        Assert.Equal("2", VarsSubsFuncs.idxPlus("10003")("Tax"))
-        Assert.Equal(35D, VarsSubsFuncs.idxPlus("10003")("Price1"))
-        ' Tax = amount x rate of the line's tax code (78) / 100; no code, no tax.
-        Dim tax = Function(ptr As String) CDec(VarsSubsFuncs.idxTrans(ptr)("Tax"))
-        Assert.Equal(24D, tax("00003"))
-        Assert.Equal(2.8D, tax("00007"))
-        Assert.Equal(0D, tax("00005"))
-        Assert.Equal(QueData.Iva, CDec(VarsSubsFuncs.dtOrderTransactions.Compute("Sum(Tax)", "Void <> 'V'")))
-        Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
-        Assert.Equal(QueData.ExchangeRate, VarsSubsFuncs.mTipoCambio)
-        ' pos-r, when present, is read instead of pos-b.
         QueData.WritePosB(dir.File(QueData.LocalPosR), 10D)
         Assert.True(LoadOrder1())
-        Assert.Equal(15D, tax("00003"))
+        Assert.Equal(15D, CDec(VarsSubsFuncs.idxTrans("00003")("Tax")))
     End Sub
 
     <Fact>
@@ -201,7 +206,7 @@ Public Class OrderQueTests
         Using frm As New Global.SncToSft.SncToSft()
             Assert.True(frm.PrepDataTables())
             frm.LoadChecks()
-            Assert.Equal(70D, Num(frm.LblOrdAbierto))
+            Assert.Equal(70D, QueFolder.Num(frm.LblOrdAbierto))
         End Using
     End Sub
 

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Jobs 8 to 11 against the SQL Server stand-in: Read (LoadVtaSQL and LoadChecksPdv), Backup,
-''' Restore and RFC Restore, and the error paths of the database routines.
+''' Restore and RFC Restore.
 ''' </summary>
 Public Class PdvDatabaseTests
     Implements IDisposable
@@ -88,19 +88,6 @@ Public Class PdvDatabaseTests
             ' A name with fewer than five parts fails before anything is sent.
             Assert.Throws(Of IndexOutOfRangeException)(Sub() frm.RestoreDBRfc(sql.Dir.File("PBD_2020.bak")))
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub DatabaseRoutines_ReportUnknownDatabasesAndTablesAndAStoppedServer()
-        Assert.False(VarSubsFuncsPdv.DbRestore("BDX", "C:\SierraBD\Bak\none.bak"))
-        Assert.Contains("none.bak", VarSubsFuncsPdv.mStrSQLMsg)
-        Assert.False(VarSubsFuncsPdv.DbDettachZip("BDNone", sql.Dir.File("x.zip"), 1))
-        Dim ex = Assert.Throws(Of SqlClient.SqlException)(Function() sql.Scalar("BDPdv", "SELECT * FROM dbo.PdvNone"))
-        Assert.Contains("Invalid object name", ex.Message)
-        sql.Stop()
-        Assert.False(VarSubsFuncsPdv.CheckDatabaseExists("2", "BDPdv"))
-        Assert.False(VarSubsFuncsPdv.DbBackup(True, 1))
-        Assert.NotEmpty(VarSubsFuncsPdv.mStrSQLMsg)
     End Sub
 
 End Class

@@ -31,6 +31,32 @@ Friend NotInheritable Class QueFolder
         QueData.WritePosB(File(QueData.LocalPosB))
     End Sub
 
+    ''' <summary>
+    ''' Writes the day's backup C:\BDrive\ZBack\BK<MMddyyyy>.ZIP holding Order1.que and POS-B.
+    ''' </summary>
+    Public Sub WriteBackup(day As Date)
+        Dim src As String = File("zip-" & day.ToString("yyyyMMdd"))
+        IO.Directory.CreateDirectory(src)
+        QueData.WriteDay(src, "Order1.que", day)
+        QueData.WritePosB(IO.Path.Combine(src, "POS-B"))
+        IO.Compression.ZipFile.CreateFromDirectory(src, File("C:\BDrive\ZBack\BK" & day.ToString("MMddyyyy") & ".ZIP"))
+    End Sub
+
+    ''' <summary>A label's number, as the program formats it.</summary>
+    Public Shared Function Num(l As Windows.Forms.Label) As Decimal
+        Return Decimal.Parse(l.Text, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>Pumps messages until done, so the workers' ProgressChanged and RunWorkerCompleted run.</summary>
+    Public Shared Sub WaitFor(done As Func(Of Boolean))
+        Dim sw = Stopwatch.StartNew()
+        While Not done()
+            Assert.True(sw.Elapsed.TotalSeconds < 60, "timed out")
+            Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     ''' <summary>Raises a control's Click (or a form's Load) as Windows Forms does, so the Handles clauses run.</summary>
     Public Shared Sub Raise(target As Object, Optional name As String = "OnClick")
         target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})

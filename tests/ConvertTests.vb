@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Jobs 5 to 7 against the SQL Server stand-in: Convert (SBaseToSQL and its worker), Save, and
 ''' Rango Fec over days read from their backups; then the rules QueToSQL fills the Pdv tables by.

@@ -431,7 +431,7 @@ Partial Public Class SncToSft
     Public Function RestoreDBRfc(strFile As String) As Boolean
         ' C:\SierraBD\SncActBk\202012\PBD_20201211_122951_S_Result.zip
 
-        VarsSubsFuncs.strServerName = TxbSQLPdv.Text.Trim
+        Dim strServerName As String = TxbSQLPdv.Text.Trim
 
 
         Dim strBaseName As String
@@ -485,7 +485,7 @@ ALTER AUTHORIZATION ON DATABASE::" & strDbSql & " TO SA
 
         ' Connects with SQL Server authentication as sa, the same login the script assigns as
         ' owner.
-        sqlConTxt = "Server=" & VarsSubsFuncs.strServerName & ";uid=sa;pwd=YOUR_SA_PASSWORD;"
+        sqlConTxt = "Server=" & strServerName & ";uid=sa;pwd=YOUR_SA_PASSWORD;"
 
         ' Any failure to connect, restore or change owner is written to the log, shown in a
         ' message box, and reported as False.

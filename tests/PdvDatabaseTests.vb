@@ -73,7 +73,10 @@ Public Class PdvDatabaseTests
         Dim rfcBak As String = sql.Dir.File("PBD_20201211_122951_S_Result.bak")
         IO.File.Copy(BackupFile, rfcBak)
         Using frm = sql.NewForm()
+            Dim strPosServer As String = VarsSubsFuncs.strServerName
             Assert.True(frm.RestoreDBRfc(rfcBak))
+            ' The POS server that Lee saves to NQue.dat stays as it was.
+            Assert.Equal(strPosServer, VarsSubsFuncs.strServerName)
             Assert.Equal(2, sql.Scalar("PBD_20201211_122951", "SELECT COUNT(*) FROM PdvCta"))
             ' The same inside a zip under the program's folder, as the RFC Restore button:
             ' extracted into C:\RunDir first.

@@ -17,7 +17,7 @@ Public Class Encryption
         AES.Key = hash
         AES.Mode = CipherMode.ECB
         Dim DESEncrypter As ICryptoTransform = AES.CreateEncryptor
-        Dim Buffer As Byte() = ASCIIEncoding.ASCII.GetBytes(text)
+        Dim Buffer As Byte() = Encoding.UTF8.GetBytes(text)
         encrypted = Convert.ToBase64String(DESEncrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
         Return encrypted
 
@@ -38,7 +38,7 @@ Public Class Encryption
         AES.Mode = CipherMode.ECB
         Dim DESDecrypter As ICryptoTransform = AES.CreateDecryptor
         Dim Buffer As Byte() = Convert.FromBase64String(text)
-        decrypted = Encoding.ASCII.GetString(DESDecrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
+        decrypted = Encoding.UTF8.GetString(DESDecrypter.TransformFinalBlock(Buffer, 0, Buffer.Length))
 
         Return decrypted
 

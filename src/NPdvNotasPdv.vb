@@ -61,15 +61,16 @@ Public Class NPdvNotasPdv
 
         End Select
 
+        ' Index 0 is "*", which the handler turns into the filter "S Like '*'". In a DataView
+        ' expression that wildcard matches every non-null S value. These filters are set before
+        ' the load below starts, so the worker is not changing the binding sources meanwhile.
+        CboCta.SelectedIndex = 0
+        CboCdx.SelectedIndex = 0
+        CboPag.SelectedIndex = 0
         ' Setting SelectedIndex raises SelectedIndexChanged, so this line already starts a load
         ' through LoadAllDataTables. The call at the end of Load then finds the worker busy and
         ' only disables controls and unbinds the grids.
         CboSource.SelectedIndex = 0
-        ' Index 0 is "*", which the handler turns into the filter "S Like '*'". In a DataView
-        ' expression that wildcard matches every non-null S value.
-        CboCta.SelectedIndex = 0
-        CboCdx.SelectedIndex = 0
-        CboPag.SelectedIndex = 0
 
         GetResources()
         intSucT = mStrSucursalId
@@ -254,7 +255,7 @@ Public Class NPdvNotasPdv
         Try 'This is for Vods
             If dgvFolios.Columns.Contains(txtT & "_Vod") Then
                 For j As Integer = 0 To dgvFolios.Rows.Count - 1
-                    If dgvFolios.Rows(j).Cells(txtT & "_Vod").Value = "V" Then
+                    If dgvFolios.Rows(j).Cells(txtT & "_Vod").Value.ToString = "V" Then
                         For i As Integer = 0 To dgvFolios.Rows(j).Cells.Count - 1
                             dgvFolios.Rows(j).Cells(i).Style.BackColor = Color.Yellow
                         Next
@@ -714,7 +715,7 @@ Public Class NPdvNotasPdv
 
         Dim swCols As System.IO.StreamWriter
         Try
-            swCols = New System.IO.StreamWriter(CurrentDir & " \ " & stCols & "_Cols.txt", False)
+            swCols = New System.IO.StreamWriter(CurrentDir & "\" & stCols & "_Cols.txt", False)
             For Each stLine As String In listCols
                 ' Split takes the text after the index prefix. A column name containing a comma
                 ' would be cut short at that comma.
@@ -755,7 +756,7 @@ Public Class NPdvNotasPdv
 
         Try
 
-            Dim srtRec As String = DgvCta.Rows(e.RowIndex).Cells("PdvCta_Con").Value
+            Dim srtRec As Object = DgvCta.Rows(e.RowIndex).Cells("PdvCta_Con").Value
 
             If IsDBNull(srtRec) Then Exit Sub
 
@@ -1059,7 +1060,7 @@ Public Class NPdvNotasPdv
     ''' </summary>
     Public Sub ChangeComputeTxt()
         If cPdvCdx.Columns.Contains("S") Then TxbCompFiltCdx.Text &= " AND S NOT LIKE 'd'"
-        If cPdvPag.Columns.Contains("S") Then TxbCompFiltPag.Text &= " S NOT LIKE 'd'"
+        If cPdvPag.Columns.Contains("S") Then TxbCompFiltPag.Text &= " AND S NOT LIKE 'd'"
     End Sub
 
 #Region "CboS"

@@ -142,23 +142,27 @@ Public Class NotasQuev3
             dtTmp3.ImportRow(row)
         Next
 
-        ' Venta Total
-        Dim sumV As Decimal = dtTmp3.Compute("Sum(Charges)", Nothing)
+        ' Venta Total. With no rows a sum is DBNull, which is shown as 0.
+        Dim objSum As Object = dtTmp3.Compute("Sum(Charges)", Nothing)
+        Dim sumV As Decimal = If(IsDBNull(objSum), 0, objSum)
         ' These four labels are also written by FillTotals, which uses different rules: there,
         ' Venta Total is summed from transaction Amount. Whichever method ran last decides what is
         ' shown.
         LblOrdTotalVta.Text = "Venta Total: " & sumV.ToString("#,##0.00")
         '### Totales
         'IVA
-        sumV = dtTmp3.Compute("Sum(Tax)", Nothing)
+        objSum = dtTmp3.Compute("Sum(Tax)", Nothing)
+        sumV = If(IsDBNull(objSum), 0, objSum)
         LblOrdTotalIva.Text = "IVA: " & sumV.ToString("#,##0.00")
 
         'CAMBIO
-        sumV = dtTmp3.Compute("Sum(Change)", Nothing)
+        objSum = dtTmp3.Compute("Sum(Change)", Nothing)
+        sumV = If(IsDBNull(objSum), 0, objSum)
         LblOrdTotalCambio.Text = "Cambio: " & sumV.ToString("#,##0.00")
 
         'COBRADO
-        sumV = dtTmp3.Compute("Sum(Credits)", Nothing)
+        objSum = dtTmp3.Compute("Sum(Credits)", Nothing)
+        sumV = If(IsDBNull(objSum), 0, objSum)
         LblOrdTotalCobrado.Text = "Cobrado: " & sumV.ToString("#,##0.00")
 
         ' Called before binding so the RowTemplate height and read-only state apply to the rows
@@ -353,7 +357,7 @@ Public Class NotasQuev3
             dgv1.ColumnHeadersDefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
             dgv1.ColumnHeadersHeight = 20
             dgv1.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
-            DgvOrder2.ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Sunken
+            dgv1.ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.Sunken
 
             dgv1.ColumnHeadersVisible = True
             dgv1.RowHeadersVisible = False
@@ -1222,12 +1226,12 @@ Public Class NotasQuev3
             End Try
         Else
             Try
-                ' A missing file is created with defaults (host name, unchecked, "0", unchecked,
-                ' today) and is then read back the same way.
+                ' A missing file is created with defaults (host name, unchecked, the selected
+                ' order, unchecked, today) and is then read back the same way.
                 Dim swLogTmp As New StreamWriter(strNQueDatFile, False)
                 swLogTmp.WriteLine(Dns.GetHostName())
                 swLogTmp.WriteLine("0")
-                swLogTmp.WriteLine("0")
+                swLogTmp.WriteLine(CboOrder.Text)
                 swLogTmp.WriteLine("0")
                 swLogTmp.WriteLine(Date.Now.ToString("MMddyyyy"))
                 swLogTmp.Close()
@@ -1503,7 +1507,7 @@ Public Class NotasQuev3
             ' Runs over whatever DataTable the grid currently shows, so it follows the last query.
             ' The expression must be an aggregate such as Sum(Amount), and only the expression has
             ' its quotes converted. When the grid holds a list instead of a DataTable, or the
-            ' expression fails, decC keeps its previous value, and that value is shown.
+            ' expression fails, 0 is shown.
             objDec = dt.Compute(TxbCompRecs.Text.Trim.Replace("""", "'"), TxbCompFiltRecs.Text.Trim)
             If IsDBNull(objDec) Then
                 decC = 0
@@ -1512,7 +1516,7 @@ Public Class NotasQuev3
             End If
 
         Catch ex As Exception
-
+            decC = 0
         End Try
         TxbR1.Text = decC
     End Sub
@@ -1529,7 +1533,7 @@ Public Class NotasQuev3
                 decC = CDec(objDec)
             End If
         Catch ex As Exception
-
+            decC = 0
         End Try
         TxbR2.Text = decC
     End Sub

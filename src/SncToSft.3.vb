@@ -284,7 +284,7 @@ Partial Public Class SncToSft
                 Dim newTextFile As StreamWriter = New StreamWriter(strDatFile, False)
                 newTextFile.WriteLine(System.Net.Dns.GetHostName())
                 newTextFile.WriteLine("0")
-                newTextFile.WriteLine("0")
+                newTextFile.WriteLine(CboOrder.Text)
                 newTextFile.WriteLine("0")
                 newTextFile.WriteLine(DateTime.Now.ToString("MMddyyyy"))
                 newTextFile.Close()

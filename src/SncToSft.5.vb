@@ -84,8 +84,8 @@ Partial Public Class SncToSft
                 row("PdvCta_Hor") = dw("Time").ToString.Insert(2, ":")
                 Dim strDate As String = dw("Date") & " " & dw("Time")
                 ' Date "MMddyy" and time "HHmm" are parsed with the current culture. A bad value
-                ' throws, so the account row is skipped, but its pointer is already in lstCorr and
-                ' its detail lines still load.
+                ' throws, so the account row is skipped, and the Catch takes its pointer back out of
+                ' lstCorr.
                 Dim newDate As DateTime = DateTime.ParseExact(strDate, "MMddyy HHmm", Nothing)
                 row("PdvCta_Fec") = newDate
 
@@ -95,7 +95,6 @@ Partial Public Class SncToSft
                 Dim StrG As String = dw("Guests")
                 If StrG = "0" Then StrG = "1"
                 row("PdvCta_Per") = StrG
-                row("PdvCta_Per") = dw("Guests")
                 row("PdvCta_Not") = dw("Checks")
                 row("PdvCta_Abr") = dw("PrimaryServer")
                 row("PdvCta_Cla") = dw("ServerClass")
@@ -186,8 +185,7 @@ Partial Public Class SncToSft
                 row("PdvCta_Dia") = newDate.Day.ToString
                 row("PdvCta_Tip") = "1"
 
-                ' PdvCta_Hom copies the guest count as finally stored, which is the raw Guests
-                ' value.
+                ' PdvCta_Hom copies the guest count as stored, where 0 guests became 1.
                 row("PdvCta_Hom") = row("PdvCta_Per")
 
                 row("PdvCta_Fwd") = 0
@@ -208,8 +206,11 @@ Partial Public Class SncToSft
                 VarSubsFuncsPdv.PdvCta.Rows.Add(row)
 
             Catch ex As Exception
-                ' A failed order only adds its message to strErr, and the loop goes on to the next
-                ' order.
+                ' A failed order is taken back out of lstCorr and its number reused, so no items
+                ' or payments load for it. Its message goes to strErr, and the loop goes on to the
+                ' next order.
+                lstCorr.RemoveAt(lstCorr.Count - 1)
+                nCons -= 1
                 strErr += ex.Message & vbCrLf
             End Try
 
@@ -472,8 +473,9 @@ nextxmn:
                         GoTo nextxmnpagos
                     End If
 
-                    ' In this pass voided lines are dropped before any other check.
-                    If strCont.Substring(29, 1) = "V" Then
+                    ' In this pass voided lines are dropped before any other check, but for 973 and
+                    ' 971 lines, whose voids are handled below.
+                    If strCont.Substring(29, 1) = "V" AndAlso Not (strCont.Substring(30, 5).StartsWith("973") Or strCont.Substring(30, 5).StartsWith("971")) Then
                         GoTo nextxmnpagos
                     End If
 

@@ -110,29 +110,31 @@ Partial Public Class SncToSft
                 dtaux.TableName = dt.TableName
                 dtaux.Columns.Remove("S")
             End If
-            Dim CN As New SqlConnection(connectionString)
+            Using CN As New SqlConnection(connectionString)
 
-            CN.Open()
-            Dim transactionSql As SqlTransaction = CN.BeginTransaction()
+                CN.Open()
+                Dim transactionSql As SqlTransaction = CN.BeginTransaction()
 
-            Try
-                Dim bulkCopy As SqlBulkCopy = New SqlBulkCopy(CN, SqlBulkCopyOptions.TableLock, transactionSql)
+                Try
+                    Using bulkCopy As SqlBulkCopy = New SqlBulkCopy(CN, SqlBulkCopyOptions.TableLock, transactionSql)
 
-                ' The whole table goes in one batch inside one transaction, under a table lock.
-                bulkCopy.BatchSize = dtaux.Rows.Count
-                bulkCopy.BulkCopyTimeout = "60"
-                bulkCopy.DestinationTableName = dtaux.TableName
+                        ' The whole table goes in one batch inside one transaction, under a table lock.
+                        bulkCopy.BatchSize = dtaux.Rows.Count
+                        bulkCopy.BulkCopyTimeout = "60"
+                        bulkCopy.DestinationTableName = dtaux.TableName
 
-                bulkCopy.WriteToServer(dtaux)
-                transactionSql.Commit()
-            Catch ex As Exception
-                ' Rollback undoes only the bulk copy. The truncate above ran on its own
-                ' connection, so a failed load leaves the table empty.
-                transactionSql.Rollback()
-                MsgBox(dt.TableName & " - " & ex.Message)
-            End Try
+                        bulkCopy.WriteToServer(dtaux)
+                        transactionSql.Commit()
+                    End Using
+                Catch ex As Exception
+                    ' Rollback undoes only the bulk copy. The truncate above ran on its own
+                    ' connection, so a failed load leaves the table empty.
+                    transactionSql.Rollback()
+                    MsgBox(dt.TableName & " - " & ex.Message)
+                End Try
 
-            CN.Close()
+                CN.Close()
+            End Using
         Catch ex As Exception
             MsgBox(dt.TableName & " - " & ex.Message)
         End Try

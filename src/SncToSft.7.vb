@@ -298,6 +298,7 @@ Partial Public Class SncToSft
         decCorrecciones = 0
         decAbierto = 0
         decPropinas = 0
+        decVtaAnt = 0
         _pay91Total = 0
         _pay92Total = 0
         _pay93Total = 0
@@ -495,6 +496,8 @@ ALTER AUTHORIZATION ON DATABASE::" & strDbSql & " TO SA
                 con.Open()
 
                 Using cmd As New SqlCommand(sqlComTxt, con)
+                    ' A restore takes as long as it takes, so the command has no time limit.
+                    cmd.CommandTimeout = 0
                     cmd.ExecuteNonQuery()
                 End Using
 

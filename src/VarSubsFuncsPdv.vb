@@ -63,6 +63,8 @@ Public Module VarSubsFuncsPdv
             Using conn As New SqlConnection(SqlConnString("master"))
                 conn.Open()
                 Using cmd As New SqlCommand(strSql, conn)
+                    ' A backup or restore takes as long as it takes, so the command has no time limit.
+                    cmd.CommandTimeout = 0
                     cmd.Parameters.AddRange(prms)
                     cmd.ExecuteNonQuery()
                 End Using

@@ -438,8 +438,9 @@ Partial Module VarsSubsFuncs
 
         Try
             mBolNoPos = True
-            ' A missing file returns without touching bolReadPOSB, so its earlier value stands.
+            ' A missing file clears bolReadPOSB, so the tables are not rebuilt from an earlier file.
             If Not File.Exists(filepath) Then
+                bolReadPOSB = False
                 Exit Sub
             Else
                 mBolNoPos = False
@@ -461,9 +462,9 @@ Partial Module VarsSubsFuncs
 
             Dim i As Integer = 0
             For intPos As Integer = 1 To Len(strSource) Step intRecLen
-                ' If the file size is not a multiple of 256 bytes, the last Substring throws and
-                ' bolReadPOSB ends False.
-                POSRArray(i) = strSource.Substring(intPos - 1, intRecLen)
+                ' If the file size is not a multiple of 256 bytes, the last record is the shorter
+                ' rest of the file.
+                POSRArray(i) = Mid(strSource, intPos, intRecLen)
                 i += 1
             Next intPos
 

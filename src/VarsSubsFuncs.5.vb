@@ -135,7 +135,7 @@ Partial Module VarsSubsFuncs
             dr("IP") = HexToStr(LeerPOStringHex(strP, 119, 24))
             dr("Line1") = HexToStr(LeerPOStringHex(strP, 23, 24))
             dr("Line2") = HexToStr(LeerPOStringHex(strP, 47, 24))
-            dr("Line3") = HexToStr(LeerPOStringHex(strP, 70, 24))
+            dr("Line3") = HexToStr(LeerPOStringHex(strP, 71, 24))
             dr("Line4") = HexToStr(LeerPOStringHex(strP, 95, 24))
             dtPOSBLAN.Rows.Add(dr)
 
@@ -460,7 +460,7 @@ Partial Module VarsSubsFuncs
 
     End Function
 
-    Public Sub EditFile(FileName As String, StartOffset As Long, Length As Long, ByVal Data() As Byte)
+    Public Function EditFile(FileName As String, StartOffset As Long, Length As Long, ByVal Data() As Byte) As Boolean
         Try
             ' Data is cut or zero-padded to exactly Length bytes. ReDim makes a new local array
             ' and leaves the caller's array untouched. FileMode.Open requires the file to exist.
@@ -469,12 +469,14 @@ Partial Module VarsSubsFuncs
             stream.Position = StartOffset
             stream.Write(Data, 0, Data.Length)
             stream.Close()
+            Return True
         Catch ex As Exception
             If Not mBolAuto Then
                 MsgBox(ex.Message, MsgBoxStyle.Critical)
             End If
+            Return False
         End Try
-    End Sub
+    End Function
 
     Public Function Hex_To_Bytes(ByVal strinput As String) As Byte()
         Dim conter As Integer = 0
@@ -503,6 +505,7 @@ Partial Module VarsSubsFuncs
 
             Dim myProcesses() As Process
             Dim i As Integer
+            Dim bolWritten As Boolean
             Try
 
 
@@ -527,8 +530,9 @@ Partial Module VarsSubsFuncs
                 If IsNumeric(strI) Then
                     ' The number is stored little-endian in 4 bytes at offset 20, which
                     ' LeeNonSetSNC reads back as hex characters 40–47. Example: 1234 → "000004D2"
-                    ' → "D2040000". Hex_To_Bytes adds a fifth zero byte, which EditFile trims.
-                    EditFile(strPathNonSet, 20, 4, Hex_To_Bytes(Reverse(Hex(strI).PadLeft(8, "0"))))
+                    ' → "D2040000". Hex_To_Bytes adds a fifth zero byte, which EditFile trims. A
+                    ' failed write still restarts SNC_TS.exe below, and the result is False.
+                    bolWritten = EditFile(strPathNonSet, 20, 4, Hex_To_Bytes(Reverse(Hex(strI).PadLeft(8, "0"))))
                 Else
                     Return False
                 End If
@@ -543,7 +547,7 @@ Partial Module VarsSubsFuncs
             Catch ex As Exception
                 Return False
             End Try
-            Return True
+            Return bolWritten
         Else
 
             ' On a 32-bit system the number goes to SetInv.exe as its only argument instead of
@@ -695,15 +699,20 @@ Partial Module VarsSubsFuncs
             Dim myStreamReaderStandard As StreamReader = myProcess.StandardOutput
             Dim myStreamReaderError As StreamReader = myProcess.StandardError
 
-            While Not myStreamReaderStandard.EndOfStream
-                Dim stream = myStreamReaderStandard.ReadLine()
-                mStr7zMsg &= stream & vbNewLine
-            End While
+            ' Standard output is read on a task of its own, so 7-Zip is never left blocked on a
+            ' full pipe.
+            Dim tskOutput As Task = Task.Run(Sub()
+                                                 While Not myStreamReaderStandard.EndOfStream
+                                                     Dim stream = myStreamReaderStandard.ReadLine()
+                                                     mStr7zMsg &= stream & vbNewLine
+                                                 End While
+                                             End Sub)
 
             While Not myStreamReaderError.EndOfStream
                 Dim strErr = myStreamReaderError.ReadLine()
                 mStr7zMsgError &= strErr & vbNewLine
             End While
+            tskOutput.Wait()
             myStreamWriter.Close()
 
             myProcess.WaitForExit()

@@ -41,18 +41,21 @@ Partial Module VarsSubsFuncs
             Dim reader As StreamReader = mP7z.StandardOutput
             Dim reader2 As StreamReader = mP7z.StandardError
 
-            ' Redirected standard output is read to its end before WaitForExit. Waiting first
-            ' could leave 7-Zip blocked on a full output pipe.
-            While Not reader.EndOfStream
-                Dim linea As String = reader.ReadLine
-                mStr7zMsg += linea + vbNewLine
+            ' Both redirected streams are read to their end before WaitForExit, standard output on
+            ' a task of its own, so 7-Zip is never left blocked on a full pipe.
+            Dim tskOutput As Task = Task.Run(Sub()
+                                                 While Not reader.EndOfStream
+                                                     Dim linea As String = reader.ReadLine
+                                                     mStr7zMsg += linea + vbNewLine
 
-            End While
+                                                 End While
+                                             End Sub)
 
             While Not reader2.EndOfStream
                 Dim linea As String = reader2.ReadLine
                 mStr7zMsgError += linea + vbNewLine
             End While
+            tskOutput.Wait()
 
             writer.Close()
 
@@ -134,16 +137,21 @@ Partial Module VarsSubsFuncs
             Dim reader As StreamReader = mP7z.StandardOutput
             Dim reader2 As StreamReader = mP7z.StandardError
 
-            While Not reader.EndOfStream
-                Dim linea As String = reader.ReadLine
-                mStr7zMsg += linea + vbNewLine
+            ' Standard output is read on a task of its own, so 7-Zip is never left blocked on a
+            ' full pipe.
+            Dim tskOutput As Task = Task.Run(Sub()
+                                                 While Not reader.EndOfStream
+                                                     Dim linea As String = reader.ReadLine
+                                                     mStr7zMsg += linea + vbNewLine
 
-            End While
+                                                 End While
+                                             End Sub)
 
             While Not reader2.EndOfStream
                 Dim linea As String = reader2.ReadLine
                 mStr7zMsgError += linea + vbNewLine
             End While
+            tskOutput.Wait()
 
             writer.Close()
 
@@ -202,16 +210,21 @@ Partial Module VarsSubsFuncs
             Dim reader As StreamReader = mP7z.StandardOutput
             Dim reader2 As StreamReader = mP7z.StandardError
 
-            While Not reader.EndOfStream
-                Dim linea As String = reader.ReadLine
-                mStr7zMsg += linea + vbNewLine
+            ' Standard output is read on a task of its own, so 7-Zip is never left blocked on a
+            ' full pipe.
+            Dim tskOutput As Task = Task.Run(Sub()
+                                                 While Not reader.EndOfStream
+                                                     Dim linea As String = reader.ReadLine
+                                                     mStr7zMsg += linea + vbNewLine
 
-            End While
+                                                 End While
+                                             End Sub)
 
             While Not reader2.EndOfStream
                 Dim linea As String = reader2.ReadLine
                 mStr7zMsgError += linea + vbNewLine
             End While
+            tskOutput.Wait()
 
             writer.Close()
 
@@ -269,16 +282,21 @@ Partial Module VarsSubsFuncs
             Dim reader As StreamReader = mP7z.StandardOutput
             Dim reader2 As StreamReader = mP7z.StandardError
 
-            While Not reader.EndOfStream
-                Dim linea As String = reader.ReadLine
-                mStr7zMsg += linea + vbNewLine
+            ' Standard output is read on a task of its own, so 7-Zip is never left blocked on a
+            ' full pipe.
+            Dim tskOutput As Task = Task.Run(Sub()
+                                                 While Not reader.EndOfStream
+                                                     Dim linea As String = reader.ReadLine
+                                                     mStr7zMsg += linea + vbNewLine
 
-            End While
+                                                 End While
+                                             End Sub)
 
             While Not reader2.EndOfStream
                 Dim linea As String = reader2.ReadLine
                 mStr7zMsgError += linea + vbNewLine
             End While
+            tskOutput.Wait()
 
             writer.Close()
 
@@ -390,8 +408,9 @@ Partial Module VarsSubsFuncs
     'Guarda los datos de un DataTable en un archivo txt delimitado por comas
     Public Sub DataTable_To_TextExcel2(table As DataTable, path As String, header As Boolean, delimiter As Char)
         ' Fields containing the delimiter are wrapped in double quotes. The last column is written
-        ' separately so no line ends with a delimiter.
-        If table.Columns.Count >= 0 AndAlso table.Rows.Count >= 0 Then
+        ' separately so no line ends with a delimiter. With no columns or no rows nothing is
+        ' written.
+        If table.Columns.Count > 0 AndAlso table.Rows.Count > 0 Then
 
             Using sw As New StreamWriter(path)
 
@@ -593,7 +612,7 @@ Partial Module VarsSubsFuncs
     Public Sub DataTable_To_Text(table As DataTable, filename As String, header As Boolean, sepChar As String)
         ' StreamWriter
         Dim writer As StreamWriter = Nothing
-        ' Any write error is swallowed by the empty Catch. Finally still closes the writer, so the
+        ' A write error is shown unless mBolAuto is set. Finally still closes the writer, so the
         ' file may be left partly written.
         Try
             ' Open file
@@ -619,9 +638,8 @@ Partial Module VarsSubsFuncs
                 s = ""
                 builder = New StringBuilder()
                 For Each column As DataColumn In table.Columns
-                    ' The quoting test looks at the column's name, not the value. Every value in a
-                    ' column whose name contains sepChar is quoted, and no other value is.
-                    If column.ToString.Contains(sepChar) Then
+                    ' A value that contains sepChar is quoted, so it stays one field.
+                    If row(column.ColumnName).ToString.Contains(sepChar) Then
                         builder.Append(s).Append("""").Append(row(column.ColumnName)).Append("""")
                     Else
                         builder.Append(s).Append(row(column.ColumnName))
@@ -632,7 +650,8 @@ Partial Module VarsSubsFuncs
                 ' use a bare LF.
                 writer.WriteLine(builder.ToString())
             Next
-        Catch
+        Catch ex As Exception
+            If Not mBolAuto Then MsgBox(ex.Message)
         Finally
             ' Dispose of writer
             If writer IsNot Nothing Then

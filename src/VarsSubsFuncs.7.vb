@@ -147,6 +147,7 @@ Partial Module VarsSubsFuncs
 
 
                 End If
+                mlstResourceFiles.Add(CurrentDir + "\" + strName)
                 ' A failed copy to mPathRootBin is ignored for this file only; the loop goes on.
                 Try
                     If (Not File.Exists(mPathRootBin + strName)) Then
@@ -262,7 +263,7 @@ Partial Module VarsSubsFuncs
             If Not IsRunAsAdmin() Then
                 Dim pi As New ProcessStartInfo
                 With pi
-                    .UseShellExecute = False
+                    .UseShellExecute = True
                     .WorkingDirectory = Environment.CurrentDirectory
                     .FileName = System.IO.Path.GetPathRoot(Environment.SystemDirectory) & "Windows\regedit.exe"
                     ' The file name and key are quoted so paths with spaces stay one argument
@@ -278,14 +279,15 @@ Partial Module VarsSubsFuncs
                         MsgBox("RegEx PsInfo - " & ex.Message)
                     End If
                 End Try
+            Else
+                Try
+                    Shell("regedit.exe /s /e " & Chr(34) & sFilename & Chr(34) & " " & Chr(34) & sKey & Chr(34), AppWinStyle.Hide)
+                Catch ex As Exception
+                    If Not mBolAuto Then
+                        MsgBox("RegEx Shell - " & ex.Message)
+                    End If
+                End Try
             End If
-            Try
-                Shell("regedit.exe /s /e " & Chr(34) & sFilename & Chr(34) & " " & Chr(34) & sKey & Chr(34), AppWinStyle.Hide)
-            Catch ex As Exception
-                If Not mBolAuto Then
-                    MsgBox("RegEx Shell - " & ex.Message)
-                End If
-            End Try
         Catch
         End Try
     End Sub
@@ -382,6 +384,8 @@ Partial Module VarsSubsFuncs
             If Not mBolAuto Then
                 MsgBox("Error Reading Email Cfg", MsgBoxStyle.Exclamation)
             End If
+        Finally
+            cn.Close()
         End Try
     End Sub
     ''' <summary>
@@ -493,6 +497,7 @@ mEmailSSL = @mEmailSSL;"
         Dim gmailServer As New GGSMTP_GMAIL(mEmailAccount, mEmailPassword, mEmailServer, CInt(mEmailPort), CBool(mEmailSSL))
 
         ToAddressies = PrepStringArray(sendTo)
+        attachs = Nothing
         If attach <> "" Then
             attachs = PrepStringArray(attach)
         End If
@@ -592,16 +597,17 @@ mEmailSSL = @mEmailSSL;"
                 postStream.Write(byteData, 0, byteData.Length)
             End Using
 
-            Dim response As WebResponse = rqDel.GetResponse()
-            stResFile = response.GetResponseStream()
+            Using response As WebResponse = rqDel.GetResponse()
+                stResFile = response.GetResponseStream()
 
-            Dim jsonObj = JObject.Parse(New StreamReader(stResFile).ReadToEnd())
+                Dim jsonObj = JObject.Parse(New StreamReader(stResFile).ReadToEnd())
 
-            If CType(jsonObj("Status"), String) <> "200" Then
-                strReturn = False
-            Else
-                strReturn = True
-            End If
+                If CType(jsonObj("Status"), String) <> "200" Then
+                    strReturn = False
+                Else
+                    strReturn = True
+                End If
+            End Using
 
         Catch ex As Exception
         End Try

@@ -25,6 +25,21 @@ Public Class BackupRemoteTests
         Assert.Equal(QueData.Company, VarsSubsFuncs.mNombreEmpresa.Trim())
         Assert.Equal(QueData.SubTotal, CDec(VarsSubsFuncs.dtOrderRecs.Compute("Sum(Charges)", "")))
         Assert.False(VarsSubsFuncs.LoadOrderQue(1, "", True, True, "01012001", True, False))
+        ' A damaged backup, whose failing entries fill 7-Zip's error output, does not hang the read.
+        Dim strDamaged As String = dir.File("C:\BDrive\ZBack\BK01022001.ZIP")
+        Using z = IO.Compression.ZipFile.Open(strDamaged, IO.Compression.ZipArchiveMode.Create)
+            For i = 1 To 4000
+                Using sw As New StreamWriter(z.CreateEntry("Order1.que").Open())
+                    sw.Write("ABCDEFGH")
+                End Using
+            Next
+        End Using
+        ' Every entry's CRC (bytes 14-17 of the first header) is overwritten, so each one fails.
+        Dim encLatin1 = Text.Encoding.GetEncoding(28591)
+        Dim bytZip As Byte() = File.ReadAllBytes(strDamaged)
+        File.WriteAllBytes(strDamaged, encLatin1.GetBytes(encLatin1.GetString(bytZip).Replace(encLatin1.GetString(bytZip, 14, 4), "XXXX")))
+        Dim tskLoad = Threading.Tasks.Task.Run(Function() VarsSubsFuncs.LoadOrderQue(1, "", True, True, "01022001", True, False))
+        Assert.True(tskLoad.Wait(60000), "7-Zip was left blocked")
     End Sub
 
     <Fact>

@@ -68,7 +68,7 @@ Public Class NPdvTests
             ' Load read branch 0's settings: point them at the stand-in again. A Read that fails
             ' first (BDPdv_Bk does not exist yet) leaves the viewer able to read.
             Global.SncToSft.VarSubsFuncsPdv.mStrSQLPdvSvr = svr
-            Using main = sql.NewForm(), tmrAnswer = sql.AnswerDialogs("")
+            Using main = sql.NewForm(), tmrAnswer = sql.Dir.AnswerDialogs("")
                 Assert.False(main.LoadVtaSQL("BDPdv_Bk"))
                 frm.CboSource.SelectedIndex = 1
                 QueFolder.WaitFor(Function() Not frm.BgwLoad.IsBusy)

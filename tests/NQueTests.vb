@@ -78,7 +78,7 @@ Public Class NQueTests
                 Assert.StartsWith(c.Item2, Cells(frm.DgvOrder1, "ListQ"))
             Next
 
-            ' Select and Compute on both grids; a bad expression keeps the last result.
+            ' Select and Compute on both grids; a bad expression gives 0.
             QueFolder.Raise(frm.BtnOrderRecord)
             frm.TxbQryRecs.Text = "Tendered = ""1"""
             QueFolder.Raise(frm.BtnQryRecs)
@@ -88,7 +88,7 @@ Public Class NQueTests
             Assert.Equal("205.00", frm.TxbR1.Text)
             frm.TxbCompRecs.Text = "Sum(Charges"
             QueFolder.Raise(frm.BtnCompRecs)
-            Assert.Equal("205.00", frm.TxbR1.Text)
+            Assert.Equal("0", frm.TxbR1.Text)
             frm.TxbQryRecs.Text = "Nope ="
             QueFolder.Raise(frm.BtnQryRecs)
             Assert.Equal(0, frm.DgvOrder1.Rows.Count)
@@ -103,12 +103,15 @@ Public Class NQueTests
             Assert.Equal("245.00", frm.TxbR2.Text)
             frm.TxbCompTrans.Text = "Sum(Nope)"
             QueFolder.Raise(frm.BtnCompTrans)
-            Assert.Equal("245.00", frm.TxbR2.Text)
+            Assert.Equal("0", frm.TxbR2.Text)
 
-            ' DGV1ToCsv and DGV2ToCsv write CurDir() & "\DGVn.csv": a header and one line a row.
+            ' DGV1ToCsv and DGV2ToCsv write CurDir() & "\DGVn.csv": a header and one line a row. A
+            ' value holding a comma is quoted.
             QueFolder.Raise(frm.BtnOrderRecord)
+            VarsSubsFuncs.dtOrderRecs.Rows(0)("Client") = "ANA, B"
             QueFolder.Raise(frm.BtnDGV1ToCSV)
             QueFolder.Raise(frm.BtnDGV2ToCSV)
+            Assert.Contains(",""ANA, B"",", File.ReadAllLines(dir.Folder & "\DGV1.csv")(1))
             For Each c In {("DGV1.csv", 5), ("DGV2.csv", 11)}
                 Dim csv As String = dir.Folder & "\" & c.Item1
                 Dim lines = File.ReadAllLines(csv)
@@ -116,6 +119,15 @@ Public Class NQueTests
                 Assert.Equal(c.Item2, lines.Length)
                 Assert.StartsWith("Pointer,", lines(0))
             Next
+            ' A file that cannot be written shows its error.
+            Directory.CreateDirectory(dir.Folder & "\DGV2.csv")
+            Global.SncToSft.VarSubsFuncsPdv.mBolAuto = False
+            Using tmrAnswer = dir.AnswerDialogs("")
+                QueFolder.Raise(frm.BtnDGV2ToCSV)
+            End Using
+            Global.SncToSft.VarSubsFuncsPdv.mBolAuto = True
+            Directory.Delete(dir.Folder & "\DGV2.csv")
+            Assert.Equal(1, dir.intBoxesClosed)
 
             ' A row of orders shows its transactions and its raw record; a transaction its own.
             frm.DgvOrder1.Rows(1).Selected = True
@@ -130,6 +142,14 @@ Public Class NQueTests
             QueData.WritePosB(dir.File(QueData.LocalPosB), 10D)
             QueFolder.Raise(frm.Button3)
             Assert.Equal(10D, CDec(VarsSubsFuncs.dtPOSBTax.Rows(0)("Tax")))
+
+            ' Total Cuentas of a day whose only order has no lines: an empty grid and zeros.
+            QueData.WriteQue(dir.File(QueData.LocalQue), {QueData.QueHeader(day, "0201", 2),
+                QueData.Order(day, 2, "000201", 1, "0101", "ANA   ", " ", 0D, 0D, 0D, 0D, "    ", 0, 0)})
+            QueFolder.Raise(frm.Button1)
+            QueFolder.Raise(frm.BtnCuentas)
+            Assert.Equal(0, frm.DgvOrder1.Rows.Count)
+            Assert.Equal("Venta Total: 0.00", frm.LblOrdTotalVta.Text)
         End Using
     End Sub
 
@@ -203,6 +223,9 @@ Public Class NQueTests
             Assert.Same(VarsSubsFuncs.dtPOSBEmp, frm.DgvPOSB.DataSource)
             frm.CboTabla.SelectedIndex = 2
             Assert.Same(VarsSubsFuncs.dtPOSBTax, frm.DgvPOSB.DataSource)
+            ' LAN: the ticket's third line starts where the second ends.
+            frm.CboTabla.SelectedIndex = 6
+            Assert.Equal("LINEA 3", frm.DgvPOSB.Rows(0).Cells("Line3").Value.ToString.TrimEnd())
         End Using
 
         ' Cfg reads the ten lines of strNQuePrnFile and Guardar writes the boxes back.

@@ -34,7 +34,7 @@ Public Class OrderQueTests
         Using frm As New Global.SncToSft.SncToSft()
             QueFolder.Raise(frm, "OnLoad")
             ' No C:\POS\NQue.dat yet: its defaults are written and read back into the window.
-            Assert.Equal({strHost, "0", "0", "0", Date.Now.ToString("MMddyyyy")}, File.ReadAllLines(dir.File("C:\POS\NQue.dat")))
+            Assert.Equal({strHost, "0", "Order1", "0", Date.Now.ToString("MMddyyyy")}, File.ReadAllLines(dir.File("C:\POS\NQue.dat")))
             Assert.Equal(strHost, frm.TxbServerName.Text)
             Assert.False(frm.ChkLocal.Checked)
             ' A server name typed in the box is saved by Lee, which reads that server's share.
@@ -173,6 +173,13 @@ Public Class OrderQueTests
         QueData.WritePosB(dir.File(QueData.LocalPosR), 10D)
         Assert.True(LoadOrder1())
         Assert.Equal(15D, CDec(VarsSubsFuncs.idxTrans("00003")("Tax")))
+        ' A file whose length is not a multiple of 256 bytes is read too, its last record short.
+        QueData.WritePosB(dir.File(QueData.LocalPosR), 20D)
+        Using fs As New FileStream(dir.File(QueData.LocalPosR), FileMode.Append)
+            fs.Write(New Byte(99) {}, 0, 100)
+        End Using
+        Assert.True(LoadOrder1())
+        Assert.Equal(30D, CDec(VarsSubsFuncs.idxTrans("00003")("Tax")))
     End Sub
 
     <Fact>

@@ -40,6 +40,13 @@ Public Class PdvDatabaseTests
             Assert.False(VarSubsFuncsPdv.PdvCor.Columns.Contains("S"))
             frm.LoadChecksPdv()
             AssertPdvTotals(frm)
+            ' An item of an earlier day ("f") is Vta Dias Anteriores; clearing the totals zeroes it too.
+            sql.Scalar("BDPdv", "INSERT INTO PdvCdx (PdvCdx_Sub, PdvCdx_Fwd, PdvCdx_Vod) VALUES (12.50, 'f', '.')")
+            Assert.True(frm.LoadVtaSQL("BDPdv"))
+            frm.LoadChecksPdv()
+            Assert.Equal("12.50", frm.LblPdvVtaAnt.Text)
+            frm.CleanChecksLblPdv()
+            Assert.Equal("0.00", frm.LblPdvVtaAnt.Text)
         End Using
     End Sub
 
@@ -61,7 +68,7 @@ Public Class PdvDatabaseTests
         sql.Scalar("BDPdv", "TRUNCATE TABLE PdvCta")
         ' The dialog is answered with the file Backup wrote: BDPdv_<date>.bak goes into BDPdv, the
         ' name up to its first "_".
-        Using frm = sql.NewForm(), tmrAnswer = sql.AnswerDialogs(BackupFile)
+        Using frm = sql.NewForm(), tmrAnswer = sql.Dir.AnswerDialogs(BackupFile)
             frm.RestoreDb()
         End Using
         Assert.Equal(2, sql.Scalar("BDPdv", "SELECT COUNT(*) FROM PdvCta"))
@@ -84,7 +91,7 @@ Public Class PdvDatabaseTests
             Using z = IO.Compression.ZipFile.Open(sql.Dir.File(strZip), IO.Compression.ZipArchiveMode.Create)
                 IO.Compression.ZipFileExtensions.CreateEntryFromFile(z, rfcBak, "PBD_20201214_100000_S_Result.bak")
             End Using
-            Using tmrAnswer = sql.AnswerDialogs(strZip)
+            Using tmrAnswer = sql.Dir.AnswerDialogs(strZip)
                 QueFolder.Raise(frm.Button1)
             End Using
             Assert.Equal(2, sql.Scalar("PBD_20201214_100000", "SELECT COUNT(*) FROM PdvCta"))

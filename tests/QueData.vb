@@ -151,14 +151,16 @@ Friend Module QueData
     End Function
 
     ''' <summary>
-    ''' Writes POS-B: company and tax tables, a terminal, the PLUs of the sample day (with their
-    ''' tax table) and its two employees. rate1 replaces the 16 % of table 1.
+    ''' Writes POS-B: company and tax tables, a terminal, its LAN ticket lines, the PLUs of the
+    ''' sample day (with their tax table) and its two employees. rate1 replaces the 16 % of table 1.
     ''' </summary>
     Public Sub WritePosB(fileName As String, Optional rate1 As Decimal = TaxRate1)
         Dim recs As New List(Of Byte()) From {
             PosRec(1, "001601" & Space(16), 23, Company.PadRight(19), 181, LE(CInt(rate1 * 100), 2),
                    183, LE(CInt(TaxRate2 * 100), 2), 219, LE(1750, 3)),
             PosRec(1, "17001 ", 23, "CAJA 1".PadRight(24)),
+            PosRec(1, "0017", 15, "01", 23, "LINEA 1".PadRight(24), 47, "SEGUNDA LINEA DEL TICKET", 71, "LINEA 3".PadRight(24),
+                   95, "LINEA 4".PadRight(24), 119, "127.0.0.1".PadRight(24)),
             Plu("10001", "TACOS", 50D, 1), Plu("10002", "REFRESCO", 20D, 1), Plu("10003", "PASTEL", 35D, 2),
             Plu("91101", "EFECTIVO", 0D, 0), Plu("91102", "DOLARES", 17.5D, 0), Plu("92101", "TARJETA", 0D, 0),
             Emp("0101", "ANA PENA", 1), Emp("0102", "LUIS", 2)}

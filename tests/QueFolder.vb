@@ -62,6 +62,35 @@ Friend NotInheritable Class QueFolder
         target.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Message boxes that AnswerDialogs closed.</summary>
+    Public intBoxesClosed As Integer
+
+    ''' <summary>
+    ''' Starts a timer that answers the dialogs opened meanwhile: an Open dialog with strFile, a
+    ''' name in the working folder, and a message box by closing it.
+    ''' </summary>
+    Public Function AnswerDialogs(strFile As String) As Windows.Forms.Timer
+        Dim tmrAnswer As New Windows.Forms.Timer With {.Interval = 10}
+        AddHandler tmrAnswer.Tick, Sub()
+                                       Dim frmTop = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).LastOrDefault()
+                                       If frmTop Is Nothing Then Return
+                                       If TypeName(frmTop) = "MessageBoxForm" Then
+                                           frmTop.Close()
+                                           intBoxesClosed += 1
+                                       End If
+                                       If frmTop.Text <> "Open" Then Return
+                                       Dim cboName = frmTop.Controls.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
+                                       Dim btnOpen = frmTop.Controls.OfType(Of Windows.Forms.Button).First(Function(c) c.Text = "Open")
+                                       ' The working folder first, then the file in it.
+                                       cboName.Text = Folder
+                                       btnOpen.PerformClick()
+                                       cboName.Text = strFile
+                                       btnOpen.PerformClick()
+                                   End Sub
+        tmrAnswer.Start()
+        Return tmrAnswer
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = oldCwd
         Global.SncToSft.VarSubsFuncsPdv.CurrentDir = oldCurrentDir

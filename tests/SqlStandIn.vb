@@ -47,29 +47,6 @@ Friend NotInheritable Class SqlStandIn
         End Using
     End Function
 
-    ''' <summary>
-    ''' Starts a timer that answers the dialogs opened meanwhile: an Open dialog with strFile, a
-    ''' name in the working folder, and a message box by closing it.
-    ''' </summary>
-    Public Function AnswerDialogs(strFile As String) As Windows.Forms.Timer
-        Dim tmrAnswer As New Windows.Forms.Timer With {.Interval = 10}
-        AddHandler tmrAnswer.Tick, Sub()
-                                       Dim frmTop = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).LastOrDefault()
-                                       If frmTop Is Nothing Then Return
-                                       If TypeName(frmTop) = "MessageBoxForm" Then frmTop.Close()
-                                       If frmTop.Text <> "Open" Then Return
-                                       Dim cboName = frmTop.Controls.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
-                                       Dim btnOpen = frmTop.Controls.OfType(Of Windows.Forms.Button).First(Function(c) c.Text = "Open")
-                                       ' The working folder first, then the file in it.
-                                       cboName.Text = Dir.Folder
-                                       btnOpen.PerformClick()
-                                       cboName.Text = strFile
-                                       btnOpen.PerformClick()
-                                   End Sub
-        tmrAnswer.Start()
-        Return tmrAnswer
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
         [Stop]()
         Global.SncToSft.VarsSubsFuncs.Read_regs(0)

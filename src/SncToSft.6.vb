@@ -8,7 +8,7 @@ Partial Public Class SncToSft
         Dim strLoCStr As String = String.Empty
 
         ' This is a fixed-column journal line. Any field past the end of a short line throws, and
-        ' the empty catch drops the row without notice.
+        ' the catch drops the row and writes the error and the line to err.log.
         Try
 
             Dim drPdvCor As DataRow = PdvCor.NewRow(), Can As Decimal, Uni As Decimal, Ext As Decimal
@@ -21,7 +21,7 @@ Partial Public Class SncToSft
                 drPdvCor.Item("PdvCor_Hor") = "00:00"
             End Try
             ' Date MMddyy at 9-14 and time HHmm at 4-7. A bad date throws and the whole line is
-            ' skipped.
+            ' skipped and logged.
             Fec = CDate(DateTime.ParseExact(line.Substring(9, 6) & " " & line.Substring(4, 4), "MMddyy HHmm", Nothing))
             drPdvCor.Item("PdvCor_Fec") = Fec
             drPdvCor.Item("PdvCor_Pos") = line.Substring(16, 2)
@@ -66,7 +66,7 @@ Partial Public Class SncToSft
 
             PdvCor.Rows.Add(drPdvCor)
         Catch ex As Exception
-
+            SaveErrLog("AddToCor: " & ex.Message, line)
         End Try
     End Sub
 

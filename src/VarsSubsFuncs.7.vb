@@ -395,8 +395,8 @@ Partial Module VarsSubsFuncs
     ''' </summary>
     Public Function Save_regs_email(Optional ByVal strT As String = "0") As Boolean
         Dim strReturn As Boolean = False
+        Dim cn As SQLiteConnection = Nothing
         Try
-            Dim cn As SQLiteConnection
             Dim cmd As SQLiteCommand
             cn = New SQLiteConnection
             cmd = New SQLiteCommand
@@ -485,6 +485,8 @@ mEmailSSL = @mEmailSSL;"
                 MsgBox("Error Saving Registry", MsgBoxStyle.Exclamation)
             End If
             strReturn = False
+        Finally
+            If cn IsNot Nothing Then cn.Close()
         End Try
         Return strReturn
     End Function

@@ -4,8 +4,10 @@ set -uo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/SncToSft.Tests.vbproj -nologo -v q || exit 1
 out=tests/bin/Debug/net48
-xvfb-run -a mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe \
-  "$out/SncToSft.Tests.dll" -noshadow -parallel none -xml "$out/results.xml"
+# The runner runs beside the tests, in their own domain: unloading a second domain can hang Mono.
+cp -n ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/* "$out/"
+xvfb-run -a mono "$out/xunit.console.exe" \
+  "$out/SncToSft.Tests.dll" -noshadow -noappdomain -parallel none -xml "$out/results.xml"
 rc=$?
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET

@@ -24,13 +24,11 @@ Partial Module VarsSubsFuncs
     ''' gives "0000". Results are longer than four characters from 40^4 = 2,560,000 upward.
     ''' </summary>
     Public Function ConvertirBase10aBase40(ByVal strBase10 As String)
-        Dim Numero = strBase10
         Dim Resto As Integer
         Dim BaseOriginal As Integer
         Dim CadenaBase40 As String = String.Empty
-        Dim strReturn As String
         ' Convertir el string a number.
-        Int32.TryParse(Numero, BaseOriginal)
+        Int32.TryParse(strBase10, BaseOriginal)
         ' Convertimos el número from base original base
         ' determinada a base 40
         Do
@@ -39,8 +37,7 @@ Partial Module VarsSubsFuncs
             CadenaBase40 = Chr(Resto + 48) & CadenaBase40
         Loop While BaseOriginal > 0
 
-        strReturn = CadenaBase40.ToString
-        Return strReturn.PadLeft(4, "0"c)
+        Return CadenaBase40.PadLeft(4, "0"c)
     End Function
     ''' <summary>
     ''' If two rows share a key, the later row replaces the earlier one in the index.
@@ -130,8 +127,7 @@ Partial Module VarsSubsFuncs
             WriteHFSIni()
             mlstResourceFiles.Clear()
             For Each mEntry As DictionaryEntry In My.Resources.ResourceManager.GetResourceSet(System.Globalization.CultureInfo.CurrentCulture, True, True).OfType(Of Object)()
-                Dim strName As String = mEntry.Key.ToString
-                strName = mEntry.Key.ToString.Replace("_", ".")
+                Dim strName As String = mEntry.Key.ToString.Replace("_", ".")
 
                 If (Not File.Exists(CurrentDir + "\" + strName)) Then
 
@@ -296,11 +292,11 @@ Partial Module VarsSubsFuncs
     ''' throws. A blank record from GetListOrderBlank has no "." at position 4, so it gives False.
     ''' </summary>
     Public Function ChkRec1() As Boolean
-        Dim strReturn As Boolean = False
+        Dim bolReturn As Boolean = False
         If listOrderQ.Item(1).Substring(4, 1) = "." Then
-            strReturn = True
+            bolReturn = True
         End If
-        Return strReturn
+        Return bolReturn
     End Function
     ''' <summary>
     ''' Only error 57 counts as locked. A successful open returns False, and any other error is
@@ -394,11 +390,10 @@ Partial Module VarsSubsFuncs
     ''' also writes an audit entry for the change.
     ''' </summary>
     Public Function Save_regs_email(Optional ByVal strT As String = "0") As Boolean
-        Dim strReturn As Boolean = False
+        Dim bolReturn As Boolean = False
         Dim cn As SQLiteConnection = Nothing
         Try
             Dim cmd As SQLiteCommand
-            cn = New SQLiteConnection
             cmd = New SQLiteCommand
             cn = New SQLiteConnection With {
                 .ConnectionString = SQLiteFuncs.ConnectionStringSQLite
@@ -430,7 +425,7 @@ mEmailSSL = @mEmailSSL;"
             cmd.Parameters("@mEmailSSL").Value = mEmailSSL
 
             cmd.ExecuteNonQuery()
-            strReturn = True
+            bolReturn = True
             If strT = "0" Then
                 mStrSucPrm_2 = String.Empty
                 sqlquery = "SELECT * FROM emailCfg;"
@@ -447,22 +442,19 @@ mEmailSSL = @mEmailSSL;"
                 ' Read_regs_email with the row just re-read. Values found only in the old list
                 ' form "De" and values found only in the new list form "A". For example, old
                 ' "a|b|c" and new "a|x|c" give "De: b - A: x".
-                Dim mAsso As String() = New String(mStrPrmEmail.Split("|"c).Length) {}
-                Dim mAssoPRM As String() = New String(mStrPrmEmail_2.Split("|"c).Length) {}
-
-                mAsso = mStrPrmEmail.Split("|"c)
-                mAssoPRM = mStrPrmEmail_2.Split("|"c)
+                Dim mAsso As String() = mStrPrmEmail.Split("|"c)
+                Dim mAssoPRM As String() = mStrPrmEmail_2.Split("|"c)
 
                 Dim mystrDif As String = String.Empty
                 Dim mystrDif_NEW As String = String.Empty
                 For Each strc In mAsso
-                    If Array.IndexOf(mAssoPRM, strc.ToString) = -1 Then
-                        mystrDif = mystrDif & strc.ToString & " - "
+                    If Array.IndexOf(mAssoPRM, strc) = -1 Then
+                        mystrDif = mystrDif & strc & " - "
                     End If
                 Next
                 For Each strc In mAssoPRM
-                    If Array.IndexOf(mAsso, strc.ToString) = -1 Then
-                        mystrDif_NEW = mystrDif_NEW & strc.ToString & " - "
+                    If Array.IndexOf(mAsso, strc) = -1 Then
+                        mystrDif_NEW = mystrDif_NEW & strc & " - "
                     End If
                 Next
                 ' Strips the trailing " - " separator, which is three characters long.
@@ -484,11 +476,11 @@ mEmailSSL = @mEmailSSL;"
             If Not mBolAuto Then
                 MsgBox("Error Saving Registry", MsgBoxStyle.Exclamation)
             End If
-            strReturn = False
+            bolReturn = False
         Finally
             If cn IsNot Nothing Then cn.Close()
         End Try
-        Return strReturn
+        Return bolReturn
     End Function
     ''' <summary>
     ''' Settings are reloaded on every call. CInt and CBool throw on an empty or non-numeric port or
@@ -562,7 +554,7 @@ mEmailSSL = @mEmailSSL;"
     ''' reply or any network error gives False.
     ''' </summary>
     Public Function SendWSDLMail(ByVal sendTo As String, ByVal strDbDate As String, Optional ByVal strF As String = "1") As Boolean
-        Dim strReturn As Boolean = False
+        Dim bolReturn As Boolean = False
         Try
             Dim bolRes As Boolean = False
             Dim strResponse As String = String.Empty
@@ -605,15 +597,15 @@ mEmailSSL = @mEmailSSL;"
                 Dim jsonObj = JObject.Parse(New StreamReader(stResFile).ReadToEnd())
 
                 If CType(jsonObj("Status"), String) <> "200" Then
-                    strReturn = False
+                    bolReturn = False
                 Else
-                    strReturn = True
+                    bolReturn = True
                 End If
             End Using
 
         Catch ex As Exception
         End Try
-        Return strReturn
+        Return bolReturn
     End Function
     ''' <summary>
     ''' The sender is taken from the current mEmailAccount, so Read_regs_email must have run first.

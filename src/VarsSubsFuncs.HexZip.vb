@@ -174,7 +174,6 @@ Partial Module VarsSubsFuncs
 
     Public Function StrToHex(Data As String) As String
         Dim strHex As String
-        Dim strRet2 As String
         Dim strOP As String
 
         strOP = ""
@@ -182,7 +181,7 @@ Partial Module VarsSubsFuncs
             While Data.Length > 0
                 ' Each character becomes at least two hex digits; codes below 16 get a leading
                 ' zero.
-                strHex = Hex(Asc(Data.Substring(0, 1).ToString()))
+                strHex = Hex(Asc(Data.Substring(0, 1)))
                 Data = Data.Substring(1)
                 If strHex.Length < 2 Then
                     strOP += "0" + strHex
@@ -190,15 +189,13 @@ Partial Module VarsSubsFuncs
                     strOP += strHex
                 End If
             End While
-            strRet2 = strOP
-            Return strRet2
+            Return strOP
         Catch ex As Exception
             Return String.Empty
         End Try
     End Function
 
     Public Function LeerPOStringHex(str As String, Pos As Integer, len As Integer) As String
-        Dim strTemp As String
         Try
 
             ' Pos is a 1-based byte position and len a byte count, with two hex characters per
@@ -207,9 +204,7 @@ Partial Module VarsSubsFuncs
             Pos = (Pos * 2) - 2
             len = (len * 2)
 
-            strTemp = str.Substring(Pos, len)
-
-            Return strTemp
+            Return str.Substring(Pos, len)
         Catch ex As Exception
             Return String.Empty
         End Try
@@ -231,7 +226,6 @@ Partial Module VarsSubsFuncs
 
                 Try
 
-                    strret = Reverse(value)
                     ' Other values are padded to 4 bytes and byte-swapped: "0500" → 0x05000000 →
                     ' 5. An unparsable value gives 0.
                     value = value.PadRight(8, "0")
@@ -284,18 +278,18 @@ Partial Module VarsSubsFuncs
     End Function
 
     Public Function DecToHexPos(value As String)
-        Dim infotext As Byte
+        Dim bytLow As Byte
         Dim data As Short
-        Dim lowerbyte As Byte
+        Dim bytHigh As Byte
         Try
             ' Negatives are reduced to their 16-bit two's complement: -2 → "FFFE" → "FEFF". Below
             ' -32768 the conversion overflows and "0" is returned.
             If value < 0 Then
                 data = CShort(value)
-                lowerbyte = CByte(CShort(data >> 8) And &HFF)
-                infotext = CByte(data And &HFF)
+                bytHigh = CByte(CShort(data >> 8) And &HFF)
+                bytLow = CByte(data And &HFF)
 
-                value = Hex(CShort(lowerbyte) << 8 Or infotext)
+                value = Hex(CShort(bytHigh) << 8 Or bytLow)
             ElseIf value > 16777215 Then
                 value = Hex(value)
                 value = value.PadLeft(8, "0")
@@ -392,7 +386,7 @@ Partial Module VarsSubsFuncs
         strDR = String.Empty
 
         For i As Integer = 0 To dr.FieldCount - 1
-            strColumn = dr.GetName(i).ToString.ToLower
+            strColumn = dr.GetName(i).ToLower
             Select Case strColumn
                 ' These columns are skipped regardless of case. All others are appended as "Name:
                 ' value|".
@@ -419,14 +413,14 @@ Partial Module VarsSubsFuncs
             If Not IO.File.Exists(strPathNonSet) Then
                 ' "qqqqqq" marks a missing or unreadable file, keeping failure apart from any
                 ' number.
-                Return strMyNonSet.ToString.PadLeft(6, "q")
+                Return strMyNonSet.PadLeft(6, "q")
             End If
 
             Try
                 ' Only the copy is read. It is deleted afterwards, and a failed delete is ignored.
                 File.Copy(strPathNonSet, strPathNonSet & ".Pr", True)
             Catch ex As Exception
-                Return strMyNonSet.ToString.PadLeft(6, "q")
+                Return strMyNonSet.PadLeft(6, "q")
             End Try
 
             bytesSnc = IO.File.ReadAllBytes(strPathNonSet & ".Pr")
@@ -453,10 +447,10 @@ Partial Module VarsSubsFuncs
             End Try
 
         Catch ex As Exception
-            strMyNonSet = strMyNonSet.ToString.PadLeft(6, "q")
+            strMyNonSet = strMyNonSet.PadLeft(6, "q")
         End Try
 
-        Return strMyNonSet.ToString.PadLeft(6, "0")
+        Return strMyNonSet.PadLeft(6, "0")
 
     End Function
 
@@ -479,17 +473,17 @@ Partial Module VarsSubsFuncs
     End Function
 
     Public Function Hex_To_Bytes(ByVal strinput As String) As Byte()
-        Dim conter As Integer = 0
-        Dim newname As Integer = 0
+        Dim intCharPos As Integer = 0
+        Dim intByteIdx As Integer = 0
         ' The array holds one byte more than the pairs it fills, so "0A0B" gives 0A 0B 00. A
         ' trailing odd character is ignored.
         Dim newvar(CInt(strinput.Length / 2)) As Byte
-        While strinput.Length > (conter + 1)
-            Dim oneset As String = strinput.Substring(conter, 2)
+        While strinput.Length > (intCharPos + 1)
+            Dim oneset As String = strinput.Substring(intCharPos, 2)
             Dim ConvInt As Long = Convert.ToInt32(oneset, 16)
-            newvar(newname) = Convert.ToByte(ConvInt)
-            conter = conter + 2
-            newname = newname + 1
+            newvar(intByteIdx) = Convert.ToByte(ConvInt)
+            intCharPos = intCharPos + 2
+            intByteIdx = intByteIdx + 1
         End While
 
         Hex_To_Bytes = newvar

@@ -168,7 +168,7 @@ Partial Module VarsSubsFuncs
     ''' otherwise it keeps its earlier value.
     ''' </summary>
     Public Function CheckOrderPointersLines(ByVal lst As List(Of String)) As Boolean
-        Dim mBolRes As Boolean = True
+        Dim bolRes As Boolean = True
         Dim listPointers As New List(Of Integer)
         Dim intPointer As Integer = 0
 
@@ -196,7 +196,7 @@ Partial Module VarsSubsFuncs
         For i As Integer = 0 To listPointers.Item(listPointers.Count - 1)
             Integer.TryParse(GetOrdDat(lst.Item(i), 16, 1) & GetOrdDat(lst.Item(i), 1, 4), intPointer)
             If intPointer <> i Then
-                mBolRes = False
+                bolRes = False
                 ListOrderChkError.Add(i)
                 ' A placeholder holds only the padded number, so position 16 reads as empty and
                 ' only the first four characters give its pointer.
@@ -208,7 +208,7 @@ Partial Module VarsSubsFuncs
             mStrOrderChkError = "Error en Registro(s): " & String.Join(", ", ListOrderChkError.ToArray)
         End If
 
-        Return mBolRes
+        Return bolRes
     End Function
 
     Public Sub EmpToDtOrderEmp(ByVal strNum As String, ByVal strName As String, ByVal strClass As String)

@@ -130,9 +130,9 @@ Partial Module VarsSubsFuncs
                         Dim i As Integer
                         Integer.TryParse(GetOrdDat(strReg, 29, 1), i)
                         drReg("Quantity") = i
-                        ' iii keeps the one-character quantity. It is used when a decimal quantity
+                        ' decIntQty keeps the one-character quantity. It is used when a decimal quantity
                         ' is present but parses to 0.
-                        Dim iii As Decimal = i
+                        Dim decIntQty As Decimal = i
                         drReg("Void") = GetOrdDat(strReg, 30, 1)
                         drReg("PLU") = GetOrdDat(strReg, 31, 5)
                         drReg("DiscCode") = GetOrdDat(strReg, 36, 1)
@@ -150,9 +150,9 @@ Partial Module VarsSubsFuncs
                         If drReg("PLU").ToString.StartsWith("9") Then
                             If drReg("Void").ToString = "V" Or drReg("Void").ToString = " " Then
                                 If GetOrdDat(strReg, 67, 1) = "." Then
-                                    Dim pp As Decimal
-                                    Decimal.TryParse(GetOrdDat(strReg, 62, 8), pp)
-                                    drReg("Tip") = pp
+                                    Dim decTip As Decimal
+                                    Decimal.TryParse(GetOrdDat(strReg, 62, 8), decTip)
+                                    drReg("Tip") = decTip
                                 Else
                                     drReg("Tip") = 0
                                 End If
@@ -164,18 +164,18 @@ Partial Module VarsSubsFuncs
                             Dim dec As Decimal
                             Decimal.TryParse(GetOrdDat(strReg, 61, 8), dec)
                             If dec = 0 Then
-                                drReg("Quantity") = iii
+                                drReg("Quantity") = decIntQty
                             Else
                                 drReg("Quantity") = dec
                             End If
                         End If
                         drReg("ScaledItem") = GetOrdDat(strReg, 69, 1)
-                        Dim d1 As Decimal
-                        Decimal.TryParse(GetOrdDat(strReg, 70, 8), d1)
-                        drReg("Amount") = d1
+                        Dim decAmount As Decimal
+                        Decimal.TryParse(GetOrdDat(strReg, 70, 8), decAmount)
+                        drReg("Amount") = decAmount
                         ' With mBolCantNeg on, a negative amount makes a positive quantity
                         ' negative. A quantity that is already negative is left as it is.
-                        If d1 < 0 Then
+                        If decAmount < 0 Then
                             If mBolCantNeg Then
                                 If drReg("Quantity") > 0 Then
                                     drReg("Quantity") = drReg("Quantity") * (-1)
@@ -188,10 +188,10 @@ Partial Module VarsSubsFuncs
                         drReg("TenderCode") = GetOrdDat(strReg, 80, 1)
                         drReg("ArchivalIndicator") = GetOrdDat(strReg, 81, 1)
                         drReg("ModifiedIndicator") = GetOrdDat(strReg, 82, 1)
-                        ' d1 is reused for the undiscounted amount, so Amount must be stored
+                        ' decAmount is reused for the undiscounted amount, so Amount must be stored
                         ' before this parse.
-                        Decimal.TryParse(GetOrdDat(strReg, 83, 8), d1)
-                        drReg("AmountUndiscounted") = d1
+                        Decimal.TryParse(GetOrdDat(strReg, 83, 8), decAmount)
+                        drReg("AmountUndiscounted") = decAmount
                         drReg("PrimaryServer") = GetOrdDat(strReg, 91, 4)
                         drReg("CurrentServer") = GetOrdDat(strReg, 95, 4)
                         drReg("DeptCode") = GetOrdDat(strReg, 99, 4)
@@ -240,11 +240,11 @@ Partial Module VarsSubsFuncs
                             drReg("Terminal") = GetOrdDat(strReg, 17, 2)
                             drReg("Order") = GetOrdDat(strReg, 21, 6)
                             drReg("Check") = GetOrdDat(strReg, 27, 1)
-                            ' i and iii are filled again from the same field so the void row does
+                            ' i and decIntQty are filled again from the same field so the void row does
                             ' not depend on values left from the block above.
                             Integer.TryParse(GetOrdDat(strReg, 29, 1), i)
                             drReg("Quantity") = i
-                            iii = i
+                            decIntQty = i
                             drReg("Void") = GetOrdDat(strReg, 30, 1)
                             drReg("PLU") = GetOrdDat(strReg, 31, 5)
                             drReg("DiscCode") = GetOrdDat(strReg, 36, 1)
@@ -259,9 +259,9 @@ Partial Module VarsSubsFuncs
                             If drReg("PLU").ToString.StartsWith("9") Then
                                 If drReg("Void").ToString = "V" Or drReg("Void").ToString = " " Then
                                     If GetOrdDat(strReg, 67, 1) = "." Then
-                                        Dim pp As Decimal
-                                        Decimal.TryParse(GetOrdDat(strReg, 62, 8), pp)
-                                        drReg("Tip") = pp
+                                        Dim decTip As Decimal
+                                        Decimal.TryParse(GetOrdDat(strReg, 62, 8), decTip)
+                                        drReg("Tip") = decTip
                                     Else
                                         drReg("Tip") = 0
                                     End If
@@ -272,15 +272,15 @@ Partial Module VarsSubsFuncs
                                 Dim dec As Decimal
                                 Decimal.TryParse(GetOrdDat(strReg, 61, 8), dec)
                                 If dec = 0 Then
-                                    drReg("Quantity") = iii
+                                    drReg("Quantity") = decIntQty
                                 Else
                                     drReg("Quantity") = dec
                                 End If
                             End If
                             drReg("ScaledItem") = GetOrdDat(strReg, 69, 1)
-                            Decimal.TryParse(GetOrdDat(strReg, 70, 8), d1)
-                            drReg("Amount") = d1
-                            If d1 < 0 Then
+                            Decimal.TryParse(GetOrdDat(strReg, 70, 8), decAmount)
+                            drReg("Amount") = decAmount
+                            If decAmount < 0 Then
                                 If mBolCantNeg Then
                                     If drReg("Quantity") > 0 Then
                                         drReg("Quantity") = drReg("Quantity") * (-1)
@@ -292,8 +292,8 @@ Partial Module VarsSubsFuncs
                             drReg("TenderCode") = GetOrdDat(strReg, 80, 1)
                             drReg("ArchivalIndicator") = GetOrdDat(strReg, 81, 1)
                             drReg("ModifiedIndicator") = GetOrdDat(strReg, 82, 1)
-                            Decimal.TryParse(GetOrdDat(strReg, 83, 8), d1)
-                            drReg("AmountUndiscounted") = d1
+                            Decimal.TryParse(GetOrdDat(strReg, 83, 8), decAmount)
+                            drReg("AmountUndiscounted") = decAmount
                             drReg("PrimaryServer") = GetOrdDat(strReg, 91, 4)
                             drReg("CurrentServer") = GetOrdDat(strReg, 95, 4)
                             drReg("DeptCode") = GetOrdDat(strReg, 99, 4)

@@ -253,11 +253,11 @@ Module VarsSubsFuncs
         Try
 
             'Detecta al primer empleado
-            Dim numTempArray As String = HexToStr(LeerPOStringHex(strP, 19, 4))
+            Dim strSubRec As String = HexToStr(LeerPOStringHex(strP, 19, 4))
 
             ' Sub-records "0002" and "0003" of an employee get no row of their own. The "0002" one
             ' is read below for the clock status.
-            If numTempArray = "0002" Or numTempArray = "0003" Then Exit Sub
+            If strSubRec = "0002" Or strSubRec = "0003" Then Exit Sub
 
             Dim CLKTotalStatus As String
 

@@ -371,9 +371,8 @@ Partial Module VarsSubsFuncs
     ''' values.
     ''' </summary>
     Public Sub GetSKUValues(strD As String, Optional strS As String = "")
-        Dim off0 = 22
-        ' Offsets are absolute positions in strD, since off0 ends at 0.
-        off0 = 0
+        ' Offsets are absolute positions in strD, since off0 is 0.
+        Dim off0 = 0
         ' strS must be at least 14 characters long, and its characters 2 to 13 become the UPC. The
         ' default empty string makes Substring throw ArgumentOutOfRangeException.
         strUPC = strS.Substring(2, 12)
@@ -417,14 +416,14 @@ Partial Module VarsSubsFuncs
                 'Agregar encabezados
                 If header Then
                     For i As Integer = 0 To table.Columns.Count - 2
-                        If table.Columns(i).ColumnName.ToString().Contains(delimiter) Then
+                        If table.Columns(i).ColumnName.Contains(delimiter) Then
                             sw.Write(""""c & table.Columns(i).ColumnName & """"c & delimiter)
                         Else
                             sw.Write(table.Columns(i).ColumnName & delimiter)
                         End If
                     Next
 
-                    If table.Columns(table.Columns.Count - 1).ColumnName.ToString().Contains(delimiter) Then
+                    If table.Columns(table.Columns.Count - 1).ColumnName.Contains(delimiter) Then
                         sw.Write(""""c & table.Columns(table.Columns.Count - 1).ColumnName & """"c & Chr(10))
                     Else
                         sw.Write(table.Columns(table.Columns.Count - 1).ColumnName & Chr(10))
@@ -480,9 +479,9 @@ Partial Module VarsSubsFuncs
                     For i As Integer = 0 To table.Columns.Count - 2
                         ' Commas become apostrophes whatever the delimiter is, and
                         ' Text_To_DataTable2 turns them back.
-                        sw.Write(table.Columns(i).ColumnName.ToString.Replace(",", "'") & delimiter)
+                        sw.Write(table.Columns(i).ColumnName.Replace(",", "'") & delimiter)
                     Next
-                    sw.Write(table.Columns(table.Columns.Count - 1).ColumnName.ToString.Replace(",", "'") & Chr(10))
+                    sw.Write(table.Columns(table.Columns.Count - 1).ColumnName.Replace(",", "'") & Chr(10))
                 End If
 
                 'Agregar columnas
@@ -523,13 +522,12 @@ Partial Module VarsSubsFuncs
         ' The first line fixes the column count. Later lines with fewer fields leave the rest
         ' DBNull, and extra fields are dropped.
         For i As Integer = 0 To lines(0).Split(delimitter).Length - 1
-            Dim data As String = lines(0).Split(delimitter)(i).ToString()
+            Dim data As String = lines(0).Split(delimitter)(i)
             ' Two identical header names make Columns.Add throw DuplicateNameException.
-            table.Columns.Add(If(header, data.ToString().Replace("'", ","), ("column" & (i + 1))))
+            table.Columns.Add(If(header, data.Replace("'", ","), ("column" & (i + 1))))
         Next
 
-        Dim num As Boolean = If(header, True, False)
-        For i As Integer = (If(num, 1, 0)) To lines.Length - 1
+        For i As Integer = (If(header, 1, 0)) To lines.Length - 1
             Dim row As DataRow = table.NewRow()
             For j As Integer = 0 To lines(i).Split(delimitter).Length - 1
                 If j <= (table.Columns.Count - 1) Then
@@ -676,17 +674,17 @@ Partial Module VarsSubsFuncs
             ' Each digit is its character code minus the code of "0", so "0" to "9" give 0 to 9
             ' and later characters give 10 and up. The places weigh 1, 40, 1600 and 64000.
             ' Example: "0012" gives 1*40 + 2 = 42, returned as "000042".
-            Dim nDog = Asc(strBase40.Substring(3, 1)) - Asc("0")
-            Dim nPony = Asc(strBase40.Substring(2, 1)) - Asc("0")
-            Dim nCat = Asc(strBase40.Substring(1, 1)) - Asc("0")
-            Dim nBunny = Asc(strBase40.Substring(0, 1)) - Asc("0")
+            Dim intPlace1 = Asc(strBase40.Substring(3, 1)) - Asc("0")
+            Dim intPlace40 = Asc(strBase40.Substring(2, 1)) - Asc("0")
+            Dim intPlace1600 = Asc(strBase40.Substring(1, 1)) - Asc("0")
+            Dim intPlace64000 = Asc(strBase40.Substring(0, 1)) - Asc("0")
 
             ' With 39 in every place the result is 2559999, so it can run to seven digits. PadLeft
             ' only widens shorter results to six.
-            strBase10 = ((nDog) * 1 +
-                    (nPony) * 40 +
-                    (nCat) * 1600 +
-                    (nBunny) * 64000).ToString.PadLeft(6, "0"c)
+            strBase10 = ((intPlace1) * 1 +
+                    (intPlace40) * 40 +
+                    (intPlace1600) * 1600 +
+                    (intPlace64000) * 64000).ToString.PadLeft(6, "0"c)
         Catch ex As Exception
             strBase10 = String.Empty
         End Try

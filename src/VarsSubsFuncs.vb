@@ -326,8 +326,7 @@ Partial Friend Module VarsSubsFuncs
 
         ' Each call works in its own GUID-named folder under C:\Pos\TMP, so files copied or
         ' extracted by an earlier call are never read by mistake.
-        Dim tmpDirName As String = Guid.NewGuid.ToString
-        mStrTmpDir = "C:\Pos\TMP\" & tmpDirName.ToUpper
+        mStrTmpDir = "C:\Pos\TMP\" & Guid.NewGuid.ToString.ToUpper
         ' The folder must exist before GetOrderQue runs, because the live queue is copied into it
         ' and backups are extracted into it.
         Directory.CreateDirectory(mStrTmpDir)
@@ -526,9 +525,9 @@ Partial Friend Module VarsSubsFuncs
 
         ' The first line is read as the header record. Its field positions match the strR03
         ' layout, e.g. 41,6 is the start date MMDDYY.
-        Dim strR01 As String = listOrderQ(0).ToString
+        Dim strHeaderRec As String = listOrderQ(0)
 
-        mFechaOrder = GetOrdDat(strR01, 41, 6)
+        mFechaOrder = GetOrdDat(strHeaderRec, 41, 6)
 
         Try
             ' An MMDDYY value such as "030524" becomes DateSerial(24, 3, 5). A short or
@@ -542,21 +541,21 @@ Partial Friend Module VarsSubsFuncs
         mNombreEmpresa = strPOSBNombreEmpresa
         mTipoCambio = strPOSBTipoCambio
 
-        mAutoCloseDate = GetOrdDat(strR01, 81, 6)
-        mAutoCloseTime = GetOrdDat(strR01, 87, 4)
+        mAutoCloseDate = GetOrdDat(strHeaderRec, 81, 6)
+        mAutoCloseTime = GetOrdDat(strHeaderRec, 87, 4)
 
-        mHoraOrder = GetOrdDat(strR01, 31, 6)
+        mHoraOrder = GetOrdDat(strHeaderRec, 31, 6)
 
         ' The business name is taken from positions 91-100 and 105-120, which the strR03 layout
         ' lists as Open.
-        mOrdBussinessName1st = GetOrdDat(strR01, 91, 10)
-        mOrdBussinessName2nd = GetOrdDat(strR01, 105, 16)
+        mOrdBussinessName1st = GetOrdDat(strHeaderRec, 91, 10)
+        mOrdBussinessName2nd = GetOrdDat(strHeaderRec, 105, 16)
 
         mOrdBussinessName = mOrdBussinessName1st & mOrdBussinessName2nd
-        mLastOrderUsed = GetOrdDat(strR01, 101, 4)
-        mLastRecPoint = GetOrdDat(strR01, 121, 5)
-        mFileName = GetOrdDat(strR01, 11, 11)
-        mOrdSta = GetOrdDat(strR01, 6, 5)
+        mLastOrderUsed = GetOrdDat(strHeaderRec, 101, 4)
+        mLastRecPoint = GetOrdDat(strHeaderRec, 121, 5)
+        mFileName = GetOrdDat(strHeaderRec, 11, 11)
+        mOrdSta = GetOrdDat(strHeaderRec, 6, 5)
     End Sub
 
     ''' <summary>

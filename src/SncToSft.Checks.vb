@@ -378,8 +378,7 @@ Partial Public Class SncToSft
 
         ' A day in yyyyMMdd form gives strDbName BDPdv<yyyyMMdd>_StP and strDbFile BK<yyyyMMdd>.
         strDbFile = VarsSubsFuncs.mDatFecOrder.ToString("yyyyMMdd")
-        strDbName = strDbFile
-        strDbName = "BDPdv" & strDbName & "_StP"
+        strDbName = "BDPdv" & strDbFile & "_StP"
         strDbFile = "BK" & strDbFile
 
         With BgwQueToSQL
@@ -396,16 +395,16 @@ Partial Public Class SncToSft
     ''' <summary>
     ''' Returns False after showing a message when no server is set or when any open or fill fails.
     ''' </summary>
-    Public Function LoadVtaSQL(ByVal DbPdvName As String) As Boolean
+    Public Function LoadVtaSQL(ByVal strDbPdvName As String) As Boolean
 
-        Dim boolconection As Boolean = False
+        Dim bolSuccess As Boolean = False
 
         If VarSubsFuncsPdv.mStrSQLPdvSvr = "" Then
             MsgBox("Servidor SQL no definido!")
             Return False
         End If
 
-        VarSubsFuncsPdv.connectionString = "Server=" & VarSubsFuncsPdv.mStrSQLPdvSvr & ";uid=" & VarSubsFuncsPdv.mStrSQLPdvUsr & ";pwd=" & VarSubsFuncsPdv.mStrSQLPdvPas & ";database=" & DbPdvName
+        VarSubsFuncsPdv.connectionString = "Server=" & VarSubsFuncsPdv.mStrSQLPdvSvr & ";uid=" & VarSubsFuncsPdv.mStrSQLPdvUsr & ";pwd=" & VarSubsFuncsPdv.mStrSQLPdvPas & ";database=" & strDbPdvName
 
         ' Fresh tables on each call, so a second load does not fill on top of the previous rows.
         VarSubsFuncsPdv.PdvCta = New DataTable("PdvCta")
@@ -413,7 +412,7 @@ Partial Public Class SncToSft
         VarSubsFuncsPdv.PdvPag = New DataTable("PdvPag")
         VarSubsFuncsPdv.PdvCor = New DataTable("PdvCor")
 
-        Dim query As String = "SELECT * FROM dbo.PdvCta"
+        Dim query As String
 
         Try
             Using conn As New SqlConnection(VarSubsFuncsPdv.connectionString)
@@ -467,23 +466,23 @@ Partial Public Class SncToSft
             VarSubsFuncsPdv.PdvPag.TableName = "PdvPag"
             VarSubsFuncsPdv.PdvCor.TableName = "PdvCor"
 
-            boolconection = True
+            bolSuccess = True
 
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
         End Try
 
-        Return boolconection
+        Return bolSuccess
 
     End Function
 
     ''' <summary>
     ''' Same load as LoadVtaSQL, plus PdvPlu, against the database named BDPdv.
     ''' </summary>
-    Public Function LoadVtaSQLFecha(ByVal DbPdvName As String) As Boolean
+    Public Function LoadVtaSQLFecha(ByVal strDbPdvName As String) As Boolean
 
-        Dim boolconection As Boolean = False
+        Dim bolSuccess As Boolean = False
 
         If VarSubsFuncsPdv.mStrSQLPdvSvr = "" Then
             MsgBox("Servidor SQL no definido!")
@@ -497,7 +496,7 @@ Partial Public Class SncToSft
         VarSubsFuncsPdv.PdvPag = New DataTable("PdvPag")
         VarSubsFuncsPdv.PdvCor = New DataTable("PdvCor")
         VarSubsFuncsPdv.PdvPlu = New DataTable("PdvPlu")
-        Dim query As String = "SELECT * FROM dbo.PdvCta"
+        Dim query As String
 
         Try
             Using conn As New SqlConnection(VarSubsFuncsPdv.connectionString)
@@ -555,14 +554,14 @@ Partial Public Class SncToSft
             VarSubsFuncsPdv.PdvCor.TableName = "PdvCor"
             VarSubsFuncsPdv.PdvPlu.TableName = "PdvPlu"
 
-            boolconection = True
+            bolSuccess = True
 
         Catch ex As Exception
             MsgBox(ex.Message)
             Return False
         End Try
 
-        Return boolconection
+        Return bolSuccess
 
     End Function
 

@@ -20,7 +20,7 @@ Partial Public Class SncToSft
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BtnNque.Click
+    Private Sub BtnNque_Click(sender As Object, e As EventArgs) Handles BtnNque.Click
 
         mBolReadQue = False
         Dim frm1 As New NotasQuev3
@@ -139,7 +139,7 @@ Partial Public Class SncToSft
 
     End Sub
 
-    Private Sub SncToPdv_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub SncToSft_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Both files are named after the executable but placed in the current directory, e.g.
         ' SncToSft.exe gives SncToSft.dat and SncToSft.reg there.
@@ -242,7 +242,7 @@ Partial Public Class SncToSft
         ' Trimming '0' only affects "Order0", which becomes "Order"; the list is "Order", "Order1"
         ' ... "Order9".
         For loopValue = 0 To 9
-            CboOrder.Items.Add(CStr("Order" & loopValue).Trim("0"c))
+            CboOrder.Items.Add(("Order" & loopValue).Trim("0"c))
         Next loopValue
         ' Index 1 is "Order1"; values from the .dat file, read next, override these defaults.
         CboOrder.SelectedIndex = 1
@@ -265,13 +265,12 @@ Partial Public Class SncToSft
             Try
                 Dim strArrayValuesSRNC() As String = File.ReadAllLines(strDatFile)
                 ' An empty first line falls back to this machine's host name.
-                If strArrayValuesSRNC(0) = String.Empty Then strArrayValuesSRNC(0) = System.Net.Dns.GetHostName().ToString()
+                If strArrayValuesSRNC(0) = String.Empty Then strArrayValuesSRNC(0) = System.Net.Dns.GetHostName()
                 strServerName = strArrayValuesSRNC(0)
                 ChkLocal.CheckState = strArrayValuesSRNC(1)
                 CboOrder.Text = strArrayValuesSRNC(2)
                 ChkBK.CheckState = strArrayValuesSRNC(3)
-                Dim ttDateTime As DateTime = DateTime.ParseExact(strArrayValuesSRNC(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
-                DtpOrder.Value = ttDateTime
+                DtpOrder.Value = DateTime.ParseExact(strArrayValuesSRNC(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
                 Return True
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -295,13 +294,12 @@ Partial Public Class SncToSft
 
             Try
                 Dim strArrayValuesSRNC() As String = File.ReadAllLines(strDatFile)
-                If strArrayValuesSRNC(0) = String.Empty Then strArrayValuesSRNC(0) = System.Net.Dns.GetHostName().ToString()
+                If strArrayValuesSRNC(0) = String.Empty Then strArrayValuesSRNC(0) = System.Net.Dns.GetHostName()
                 strServerName = strArrayValuesSRNC(0)
                 ChkLocal.CheckState = strArrayValuesSRNC(1)
                 CboOrder.Text = strArrayValuesSRNC(2)
                 ChkBK.CheckState = strArrayValuesSRNC(3)
-                Dim ttDateTime As DateTime = DateTime.ParseExact(strArrayValuesSRNC(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
-                DtpOrder.Value = ttDateTime
+                DtpOrder.Value = DateTime.ParseExact(strArrayValuesSRNC(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
                 Return True
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -392,9 +390,6 @@ Partial Public Class SncToSft
             dtOrdQueRec.Columns("Pointer").SetOrdinal(13)
             dtOrdQueRec.Columns("1stTransPointer").SetOrdinal(14)
             dtOrdQueRec.Columns("LastTransPointer").SetOrdinal(15)
-            dtOrdQueRec = dtOrdQueRec
-
-            dtOrdQueTrans = dtOrdQueTrans
 
             dtOrdQueTrans.Columns("TimeM").ColumnName = "HoraT"
             dtOrdQueTrans.Columns("DateM").ColumnName = "FechaT"

@@ -210,22 +210,22 @@ Partial Public Class SncToSft
             ' open check matched.
             If drArray.Count > 0 Then
                 dtRes = drArray.CopyToDataTable
-                For Each ROCta As DataRow In dtRes.Rows
+                For Each drCta As DataRow In dtRes.Rows
 
-                    strFilter = "PdvCdx_Ptr = '" & ROCta("PdvCta_Con") & "'"
+                    strFilter = "PdvCdx_Ptr = '" & drCta("PdvCta_Con") & "'"
                     drArray = VarSubsFuncsPdv.PdvCdx.Select(strFilter)
-                    For Each ROCid As DataRow In drArray
-                        Dim strTmp As String
-                        If Not IsDBNull(ROCid("PdvCdx_Fwd")) Then
-                            strTmp = ROCid("PdvCdx_Fwd")
+                    For Each drCdx As DataRow In drArray
+                        Dim strFwd As String
+                        If Not IsDBNull(drCdx("PdvCdx_Fwd")) Then
+                            strFwd = drCdx("PdvCdx_Fwd")
                         Else
-                            strTmp = ""
+                            strFwd = ""
                         End If
-                        If ROCid("PdvCdx_Vod") = "V" Or strTmp = "f" Then
+                        If drCdx("PdvCdx_Vod") = "V" Or strFwd = "f" Then
                         Else
                             ' This accumulates with +=, so it depends on decAbierto being reset to
                             ' 0 at the top of the routine.
-                            decAbierto += ROCid("PdvCdx_Sub")
+                            decAbierto += drCdx("PdvCdx_Sub")
                         End If
                     Next
                 Next
@@ -432,7 +432,7 @@ Partial Public Class SncToSft
     Public Function RestoreDBRfc(strFile As String) As Boolean
         ' C:\SierraBD\SncActBk\202012\PBD_20201211_122951_S_Result.zip
 
-        Dim strServerName As String = TxbSQLPdv.Text.Trim
+        Dim strSqlServer As String = TxbSQLPdv.Text.Trim
 
 
         Dim strBaseName As String
@@ -486,7 +486,7 @@ ALTER AUTHORIZATION ON DATABASE::" & strDbSql & " TO SA
 
         ' Connects with SQL Server authentication as sa, the same login the script assigns as
         ' owner.
-        sqlConTxt = "Server=" & strServerName & ";uid=sa;pwd=YOUR_SA_PASSWORD;"
+        sqlConTxt = "Server=" & strSqlServer & ";uid=sa;pwd=YOUR_SA_PASSWORD;"
 
         ' Any failure to connect, restore or change owner is written to the log, shown in a
         ' message box, and reported as False.

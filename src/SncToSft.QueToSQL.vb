@@ -46,7 +46,6 @@ Partial Public Class SncToSft
         ' loaded, in Pointer order. With no match, dtOrders stays an empty table and the loop does
         ' nothing.
         dr = VarsSubsFuncs.dtOrderRecs.Select(strSelect, "Pointer")
-        dtOrders = New DataTable
         If dr.Length > 0 Then
 
             dtOrders = dr.CopyToDataTable()
@@ -92,9 +91,9 @@ Partial Public Class SncToSft
 
                 row("PdvCta_Pos") = dw("Terminal")
                 row("PdvCta_Cta") = dw("Order")
-                Dim StrG As String = dw("Guests")
-                If StrG = "0" Then StrG = "1"
-                row("PdvCta_Per") = StrG
+                Dim strGuests As String = dw("Guests")
+                If strGuests = "0" Then strGuests = "1"
+                row("PdvCta_Per") = strGuests
                 row("PdvCta_Not") = dw("Checks")
                 row("PdvCta_Abr") = dw("PrimaryServer")
                 row("PdvCta_Cla") = dw("ServerClass")
@@ -120,11 +119,11 @@ Partial Public Class SncToSft
                     row("PdvCta_Caj") = dw("Cashier")
                 End If
 
-                Dim num10 As Integer
+                Dim intFolio As Integer
 
-                Integer.TryParse(dw("Folio10"), num10)
+                Integer.TryParse(dw("Folio10"), intFolio)
 
-                row("PdvCta_Fol") = num10
+                row("PdvCta_Fol") = intFolio
                 row("PdvCta_Loc") = "1"
 
                 ' "99:99" marks no value and is stored as null.
@@ -170,11 +169,11 @@ Partial Public Class SncToSft
 
 
 
-                Integer.TryParse(dw("Folio10"), num10)
+                Integer.TryParse(dw("Folio10"), intFolio)
 
 
                 ' A folio that is zero or not numeric stores no folio text.
-                If num10 = 0 Then
+                If intFolio = 0 Then
                     row("PdvCta_FolTxt") = DBNull.Value
                 Else
                     row("PdvCta_FolTxt") = dw("Folio10")
@@ -286,7 +285,7 @@ Partial Public Class SncToSft
 
                     Try
                         ' If the time can't be read, "00:00" is used.
-                        row("PdvCdx_Hor") = strCont.Substring(4, 4).ToString.Insert(2, ":")
+                        row("PdvCdx_Hor") = strCont.Substring(4, 4).Insert(2, ":")
                     Catch ex As Exception
                         row("PdvCdx_Hor") = "00:00"
                     End Try
@@ -390,7 +389,7 @@ Partial Public Class SncToSft
                     If strCont.Substring(107, 1) <> " " Then
                         ' The one-character code is padded to two, so "3" gives "03". A blank code
                         ' stores ".".
-                        row("PdvCdx_Mca") = strCont.Substring(107, 1).ToString.PadLeft(2, "0")
+                        row("PdvCdx_Mca") = strCont.Substring(107, 1).PadLeft(2, "0")
                     Else
                         row("PdvCdx_Mca") = "."
                     End If
@@ -514,7 +513,7 @@ nextxmn:
                         row("PdvCdx_Ptr") = i
 
                         Try
-                            row("PdvCdx_Hor") = strCont.Substring(4, 4).ToString.Insert(2, ":")
+                            row("PdvCdx_Hor") = strCont.Substring(4, 4).Insert(2, ":")
                         Catch ex As Exception
                             row("PdvCdx_Hor") = "00:00"
                         End Try
@@ -538,8 +537,6 @@ nextxmn:
                             strPlu = "8898" & strPlu.Substring(4, 1)
                         ElseIf strPlu.StartsWith("971") And strPlu.Length = 5 Then
                             strPlu = "8897" & strPlu.Substring(4, 1)
-                        Else
-                            strPlu = strPlu
                         End If
 
                         row("PdvCdx_Plu") = strPlu
@@ -612,7 +609,7 @@ nextxmn:
                         row("PdvCdx_Loc") = strCont.Substring(110, 1)
 
                         If strCont.Substring(107, 1) <> " " Then
-                            row("PdvCdx_Mca") = strCont.Substring(107, 1).ToString.PadLeft(2, "0")
+                            row("PdvCdx_Mca") = strCont.Substring(107, 1).PadLeft(2, "0")
                         Else
                             row("PdvCdx_Mca") = "."
                         End If
@@ -666,7 +663,7 @@ nextxmn:
                     rowPag("PdvPag_Ptr") = i
 
                     Try
-                        rowPag("PdvPag_Hor") = strCont.Substring(4, 4).ToString.Insert(2, ":")
+                        rowPag("PdvPag_Hor") = strCont.Substring(4, 4).Insert(2, ":")
                     Catch ex As Exception
                         rowPag("PdvPag_Hor") = "00:00"
                     End Try

@@ -4,26 +4,23 @@ Imports System.Data.OleDb
 Partial Public Class SncToSft
     Inherits Form
 
-    Sub AddToCor(line As String, iiPtr As String)
-        Dim strLoCStr As String = String.Empty
+    Sub AddToCor(line As String, strPtr As String)
 
         ' This is a fixed-column journal line. Any field past the end of a short line throws, and
         ' the catch drops the row and writes the error and the line to err.log.
         Try
 
             Dim drPdvCor As DataRow = PdvCor.NewRow(), Can As Decimal, Uni As Decimal, Ext As Decimal
-            Dim Fec As Date
-            drPdvCor.Item("PdvCor_Ptr") = iiPtr
+            drPdvCor.Item("PdvCor_Ptr") = strPtr
             Try
                 ' Columns 4-7 hold HHmm, so 1435 becomes 14:35. A short line falls back to 00:00.
-                drPdvCor.Item("PdvCor_Hor") = line.Substring(4, 4).ToString.Insert(2, ":")
+                drPdvCor.Item("PdvCor_Hor") = line.Substring(4, 4).Insert(2, ":")
             Catch ex As Exception
                 drPdvCor.Item("PdvCor_Hor") = "00:00"
             End Try
             ' Date MMddyy at 9-14 and time HHmm at 4-7. A bad date throws and the whole line is
             ' skipped and logged.
-            Fec = CDate(DateTime.ParseExact(line.Substring(9, 6) & " " & line.Substring(4, 4), "MMddyy HHmm", Nothing))
-            drPdvCor.Item("PdvCor_Fec") = Fec
+            drPdvCor.Item("PdvCor_Fec") = DateTime.ParseExact(line.Substring(9, 6) & " " & line.Substring(4, 4), "MMddyy HHmm", Nothing)
             drPdvCor.Item("PdvCor_Pos") = line.Substring(16, 2)
             drPdvCor.Item("PdvCor_Loc") = line.Substring(110, 1)
             drPdvCor.Item("PdvCor_Cta") = line.Substring(20, 6)
@@ -71,7 +68,7 @@ Partial Public Class SncToSft
     End Sub
 
     Sub BulkDbToSQL(dt As DataTable)
-        Dim XQuery As String
+        Dim strQuery As String
 
         Try
 
@@ -80,15 +77,15 @@ Partial Public Class SncToSft
                                    ";database=" & strDbName
             Using cnn1 As New SqlConnection(connectionString)
                 cnn1.Open()
-                XQuery = "TRUNCATE Table " & dt.TableName
-                Using sqlCommand As New SqlCommand(XQuery, cnn1)
+                strQuery = "TRUNCATE Table " & dt.TableName
+                Using sqlCommand As New SqlCommand(strQuery, cnn1)
                     sqlCommand.ExecuteNonQuery()
                 End Using
                 ' PdvCor and PdvPlu are not reseeded. Every other table has its identity reseeded
                 ' to 0 after the truncate.
                 If dt.TableName <> "PdvCor" And dt.TableName <> "PdvPlu" Then
-                    XQuery = "DBCC CHECKIDENT('" & dt.TableName & "',RESEED,0)"
-                    Using sqlCommand1 As New SqlCommand(XQuery, cnn1)
+                    strQuery = "DBCC CHECKIDENT('" & dt.TableName & "',RESEED,0)"
+                    Using sqlCommand1 As New SqlCommand(strQuery, cnn1)
                         sqlCommand1.ExecuteNonQuery()
                     End Using
                 End If
@@ -101,8 +98,7 @@ Partial Public Class SncToSft
         End Try
 
         Try
-            Dim dtaux As New DataTable
-            dtaux = dt.Copy()
+            Dim dtaux As DataTable = dt.Copy()
             If dtaux.Columns.Contains("S") Then
                 ' Rows whose S is 'd' are left out, and S is dropped before copying. If every row
                 ' is excluded, CopyToDataTable throws and nothing is loaded.
@@ -120,7 +116,7 @@ Partial Public Class SncToSft
 
                         ' The whole table goes in one batch inside one transaction, under a table lock.
                         bulkCopy.BatchSize = dtaux.Rows.Count
-                        bulkCopy.BulkCopyTimeout = "60"
+                        bulkCopy.BulkCopyTimeout = 60
                         bulkCopy.DestinationTableName = dtaux.TableName
 
                         bulkCopy.WriteToServer(dtaux)
@@ -143,7 +139,7 @@ Partial Public Class SncToSft
     End Sub
 
     Sub UpdateDate()
-        Dim XQuery As String
+        Dim strQuery As String
 
         Try
 
@@ -152,8 +148,8 @@ Partial Public Class SncToSft
             Using cnn1 As New SqlConnection(connectionString)
                 cnn1.Open()
                 ' With no WHERE clause, every PdvPrm row gets the sales date.
-                XQuery = "UPDATE PdvPrm Set PdvPrm_FecVta = @FecVta"
-                Using cmd As New SqlCommand(XQuery, cnn1)
+                strQuery = "UPDATE PdvPrm Set PdvPrm_FecVta = @FecVta"
+                Using cmd As New SqlCommand(strQuery, cnn1)
                     cmd.CommandType = CommandType.Text
                     cmd.Parameters.Add("@FecVta ", SqlDbType.DateTime).Value = mDatFecOrder
                     cmd.ExecuteNonQuery()
@@ -167,7 +163,7 @@ Partial Public Class SncToSft
     End Sub
 
     Sub FillType9Payments(ptr As String)
-        Dim dLin As String, dAmo As Decimal, dTen As String
+        Dim strLin As String, decAmo As Decimal, strTen As String
         Try
             ' 99:99 stays when no tender line matches.
             mPdvHrc = "99:99"
@@ -178,44 +174,44 @@ Partial Public Class SncToSft
             Array.Clear(decLbl, 0, decLbl.Length)
             Select Case intMetod
                 Case 0
-                    For Each dLin In listOrderQ
-                        If dLin.Substring(8, 1) = "1" Then
+                    For Each strLin In listOrderQ
+                        If strLin.Substring(8, 1) = "1" Then
                             Try
-                                If dLin.Substring(30, 5).StartsWith("9") And
-                                    dLin.Substring(29, 1) <> "V" And
-                                    dLin.Substring(121, 1) <> "f" And
-                                    dLin.Substring(116, 5) = ptr Then
+                                If strLin.Substring(30, 5).StartsWith("9") And
+                                    strLin.Substring(29, 1) <> "V" And
+                                    strLin.Substring(121, 1) <> "f" And
+                                    strLin.Substring(116, 5) = ptr Then
 
-                                    Decimal.TryParse(dLin.Substring(69, 8), dAmo)
-                                    dTen = dLin.Substring(30, 5)
-                                    If dTen.StartsWith("91") Then
-                                        decLbl(1) += dAmo
-                                    ElseIf dTen.StartsWith("92") Then
-                                        decLbl(2) += dAmo
-                                    ElseIf dTen.StartsWith("93") Then
-                                        decLbl(3) += dAmo
-                                    ElseIf dTen.StartsWith("94") Then
-                                        decLbl(4) += dAmo
-                                    ElseIf dTen.StartsWith("95") Then
-                                        decLbl(5) += dAmo
-                                    ElseIf dTen.StartsWith("96") Then
-                                        decLbl(6) += dAmo
-                                    ElseIf dTen.StartsWith("97") Then
-                                        decLbl(7) += dAmo
-                                    ElseIf dTen.StartsWith("98") Then
-                                        decLbl(8) += dAmo
-                                    ElseIf dTen.StartsWith("99") Then
-                                        decLbl(9) += dAmo
+                                    Decimal.TryParse(strLin.Substring(69, 8), decAmo)
+                                    strTen = strLin.Substring(30, 5)
+                                    If strTen.StartsWith("91") Then
+                                        decLbl(1) += decAmo
+                                    ElseIf strTen.StartsWith("92") Then
+                                        decLbl(2) += decAmo
+                                    ElseIf strTen.StartsWith("93") Then
+                                        decLbl(3) += decAmo
+                                    ElseIf strTen.StartsWith("94") Then
+                                        decLbl(4) += decAmo
+                                    ElseIf strTen.StartsWith("95") Then
+                                        decLbl(5) += decAmo
+                                    ElseIf strTen.StartsWith("96") Then
+                                        decLbl(6) += decAmo
+                                    ElseIf strTen.StartsWith("97") Then
+                                        decLbl(7) += decAmo
+                                    ElseIf strTen.StartsWith("98") Then
+                                        decLbl(8) += decAmo
+                                    ElseIf strTen.StartsWith("99") Then
+                                        decLbl(9) += decAmo
                                     Else
-                                        decLbl(10) += dAmo
+                                        decLbl(10) += decAmo
                                     End If
                                     ' Each matching line overwrites the time, so the last one
                                     ' wins.
-                                    mPdvHrc = dLin.Substring(4, 4)
+                                    mPdvHrc = strLin.Substring(4, 4)
                                     Try
-                                        mPdvHrc = mPdvHrc.ToString.Insert(2, ":")
+                                        mPdvHrc = mPdvHrc.Insert(2, ":")
                                     Catch ex As Exception
-                                        mPdvHrc = dLin.Substring(4, 4)
+                                        mPdvHrc = strLin.Substring(4, 4)
                                     End Try
                                 End If
 
@@ -229,7 +225,6 @@ Partial Public Class SncToSft
                     ' pointer.
                     strsel = "LastTransPointer like '" & ptr & "' AND St = '1' AND Plu like '9%'"
                     drs = dtOrdQueTrans.Select(strsel, "Pointer")
-                    dtTrns = New DataTable
 
                     If drs.Length > 0 Then dtTrns = drs.CopyToDataTable()
 
@@ -237,7 +232,7 @@ Partial Public Class SncToSft
 
                         Try
                             mPdvHrc = dtTrns(dtTrns.Rows.Count - 1)("Time")
-                            mPdvHrc = mPdvHrc.ToString.Insert(2, ":")
+                            mPdvHrc = mPdvHrc.Insert(2, ":")
                         Catch ex As Exception
 
                         End Try
@@ -266,7 +261,7 @@ Partial Public Class SncToSft
                         Try
                             mPdvHrc = drc("Time")
                             Try
-                                mPdvHrc = mPdvHrc.ToString.Insert(2, ":")
+                                mPdvHrc = mPdvHrc.Insert(2, ":")
                             Catch ex As Exception
                                 mPdvHrc = drc("Time")
                             End Try
@@ -302,9 +297,7 @@ Partial Public Class SncToSft
         BulkDbToSQL(PdvPag)
         BulkDbToSQL(PdvCor)
 
-        Dim dtTmp As DataTable
-        dtTmp = PdvPlu
-        BulkDbToSQL(dtTmp)
+        BulkDbToSQL(PdvPlu)
 
         UpdateDate()
 

@@ -8,7 +8,7 @@ Module ModulePosPdv
     Public ESC As String = ChrW(27)
     Public GroupSeparator As String = ChrW(29)
 
-    Public mWidht As Int32 = 1024
+    Public mWidth As Int32 = 1024
     Public mHeight As Int32 = 768
     Public modPswSql As String = "<SQL_PASSWORD>"
     Public TimerIntervalSeconds As Int32 = 15

@@ -50,9 +50,9 @@ Public Class NPdvNotasPdv
     ''' <summary>
     ''' Holds mStrSucursalId as it was when the form loaded, so FormClosing can restore it.
     ''' </summary>
-    Private intSucT As String
+    Private strSucT As String
 
-    Private Sub FrnNPdvNotasPdv_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub NPdvNotasPdv_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Select Case intType
             Case 1
@@ -73,8 +73,8 @@ Public Class NPdvNotasPdv
         CboSource.SelectedIndex = 0
 
         GetResources()
-        intSucT = mStrSucursalId
-        ' Pairs with FormClosing, which writes intSucT back to mStrSucursalId and calls Read_regs
+        strSucT = mStrSucursalId
+        ' Pairs with FormClosing, which writes strSucT back to mStrSucursalId and calls Read_regs
         ' with it.
         Read_regs(0)
 
@@ -219,7 +219,7 @@ Public Class NPdvNotasPdv
             If dgv.Columns.Contains("P") Then dgv.Columns("P").Width = 22
 
             For Each dc As DataGridViewColumn In dgv.Columns
-                If ColumnsPdvVisible(dc.HeaderText) Then dc.Visible = False
+                If ColumnsPdvHidden(dc.HeaderText) Then dc.Visible = False
                 If ColumnsPdvN2(dc.HeaderText) Then dc.DefaultCellStyle.Format = "N2"
                 If ColumnsPdvRight(dc.HeaderText) Then dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             Next
@@ -400,7 +400,7 @@ Public Class NPdvNotasPdv
 
     End Sub
 
-    Public Function ColumnsPdvVisible(col As String) As Boolean
+    Public Function ColumnsPdvHidden(col As String) As Boolean
         Dim res As Boolean
         If listPdvHide.Contains(col, StringComparer.CurrentCultureIgnoreCase) Then res = True Else res = False
         Return res
@@ -549,21 +549,21 @@ Public Class NPdvNotasPdv
                             SCon.Open()
 
                             stSql = "Select Count(*) from " & dt.TableName
-                            Using SCon1 As New SqlCommand
-                                SCon1.Connection = SCon
-                                SCon1.CommandText = stSql
-                                SCon1.CommandType = CommandType.Text
+                            Using cmdCount As New SqlCommand
+                                cmdCount.Connection = SCon
+                                cmdCount.CommandText = stSql
+                                cmdCount.CommandType = CommandType.Text
                                 Try
-                                    Dim intL As Int16 = Convert.ToInt16(SCon1.ExecuteScalar())
+                                    Dim intL As Int16 = Convert.ToInt16(cmdCount.ExecuteScalar())
                                 Catch ex As Exception
 
                                 End Try
                             End Using
 
                             stSql = "SELECT * FROM dbo." & dt.TableName
-                            Using cmdDb As New SqlDataAdapter(stSql, SCon)
+                            Using daTable As New SqlDataAdapter(stSql, SCon)
 
-                                cmdDb.Fill(cPdvTable)
+                                daTable.Fill(cPdvTable)
 
                             End Using
 
@@ -593,29 +593,29 @@ Public Class NPdvNotasPdv
     ''' Picks the target grid by the binding source's table name, since DataTable.ToString returns
     ''' TableName. PdvCor goes to the item grid. The result is always False.
     ''' </summary>
-    Public Function LoadDTableToDGV(dt As BindingSource) As Boolean
+    Public Function LoadDTableToDGV(bs As BindingSource) As Boolean
         Dim bolRes As Boolean = False
 
-        Select Case dt.DataSource.ToString
+        Select Case bs.DataSource.ToString
             Case "PdvCta"
                 DgvBind(Nothing, DgvCta)
                 FormatoDataGridView(DgvCta, Color.GreenYellow)
-                DgvBind(dt, DgvCta)
+                DgvBind(bs, DgvCta)
                 FormatoDataGridView(DgvCta, Color.GreenYellow)
             Case "PdvCdx"
                 DgvBind(Nothing, DgvCdx)
                 FormatoDataGridView(DgvCdx, Color.Cyan)
-                DgvBind(dt, DgvCdx)
+                DgvBind(bs, DgvCdx)
                 FormatoDataGridView(DgvCdx, Color.Cyan)
             Case "PdvPag"
                 DgvBind(Nothing, DgvPag)
                 FormatoDataGridView(DgvPag, Color.LightGreen)
-                DgvBind(dt, DgvPag)
+                DgvBind(bs, DgvPag)
                 FormatoDataGridView(DgvPag, Color.LightGreen)
             Case "PdvCor"
                 DgvBind(Nothing, DgvCdx)
                 FormatoDataGridView(DgvCdx, Color.LightYellow)
-                DgvBind(dt, DgvCdx)
+                DgvBind(bs, DgvCdx)
                 FormatoDataGridView(DgvCdx, Color.LightYellow)
 
         End Select
@@ -670,9 +670,9 @@ Public Class NPdvNotasPdv
     ''' Shows index, name and width of a resized account column, for example "3,PdvCta_Fol,50".
     ''' SaveColsToText records widths in the same way.
     ''' </summary>
-    Private Sub DgvPosB_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvCta.ColumnWidthChanged
+    Private Sub DgvCta_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvCta.ColumnWidthChanged
 
-        Label1.Text = e.Column.Index & "," & e.Column.Name.ToString & "," & e.Column.Width.ToString
+        Label1.Text = e.Column.Index & "," & e.Column.Name & "," & e.Column.Width.ToString
 
     End Sub
 
@@ -733,7 +733,7 @@ Public Class NPdvNotasPdv
 
     End Sub
 
-    Private Sub LblCount_DoubleClick(sender As Object, e As EventArgs) Handles LblCountCta.DoubleClick
+    Private Sub LblCountCta_DoubleClick(sender As Object, e As EventArgs) Handles LblCountCta.DoubleClick
         DgvCta.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCellsExceptHeader)
     End Sub
 
@@ -756,11 +756,11 @@ Public Class NPdvNotasPdv
 
         Try
 
-            Dim srtRec As Object = DgvCta.Rows(e.RowIndex).Cells("PdvCta_Con").Value
+            Dim objRec As Object = DgvCta.Rows(e.RowIndex).Cells("PdvCta_Con").Value
 
-            If IsDBNull(srtRec) Then Exit Sub
+            If IsDBNull(objRec) Then Exit Sub
 
-            LoadCtaTrans(srtRec)
+            LoadCtaTrans(objRec)
 
         Catch ex As Exception
         End Try
@@ -776,11 +776,8 @@ Public Class NPdvNotasPdv
 
         Dim dtTableCdx, dtTablePag As New DataTable
 
-        Dim filter = "PdvCdx_Ptr = '" & strRec & "'"
-        Dim filter2 = "PdvPag_Ptr = '" & strRec & "'"
-
-        bsPdvCdx.Filter = filter
-        bsPdvPag.Filter = filter2
+        bsPdvCdx.Filter = "PdvCdx_Ptr = '" & strRec & "'"
+        bsPdvPag.Filter = "PdvPag_Ptr = '" & strRec & "'"
 
 
         If ChkAutoC.Checked Then
@@ -814,10 +811,9 @@ Public Class NPdvNotasPdv
     Public Function ComputeRows(dgv As DataGridView, strComp As String, strFilt As String) As Decimal
         Dim dVal As Decimal
 
-        Dim bs As New BindingSource
         ' TryCast yields Nothing when the grid is not bound through a BindingSource. The call on
         ' bs then throws inside the Try, and the result is 0.
-        bs = TryCast(dgv.DataSource, BindingSource)
+        Dim bs As BindingSource = TryCast(dgv.DataSource, BindingSource)
         Dim res As Object
 
         Try
@@ -845,7 +841,7 @@ Public Class NPdvNotasPdv
 
     End Function
 
-    Private Sub BtnCompRecs_Click(sender As Object, e As EventArgs) Handles BtnCompCta.Click
+    Private Sub BtnCompCta_Click(sender As Object, e As EventArgs) Handles BtnCompCta.Click
         TxbR1.Text = ComputeRows(DgvCta, TxbCompCta.Text, TxbCompFiltCta.Text).ToString("N2")
     End Sub
 
@@ -871,8 +867,7 @@ Public Class NPdvNotasPdv
         Dim dt As New DataTable
         Dim bsNew As New BindingSource
 
-        Dim dgvSource As New BindingSource
-        dgvSource = TryCast(dgv.DataSource, BindingSource)
+        Dim dgvSource As BindingSource = TryCast(dgv.DataSource, BindingSource)
 
         ' --- Handling the BindingSource as it is always a DtView.ToTable but will not do a datatype selection
 
@@ -1511,18 +1506,18 @@ Public Class NPdvNotasPdv
     ''' lower-case entries.
     ''' </summary>
     Public Function ExcludeFromEnabled(strTxt As String) As Boolean
-        Dim strName As New List(Of String)
-        strName.Add("pb1")
-        strName.Add("lblsta")
+        Dim lstNames As New List(Of String)
+        lstNames.Add("pb1")
+        lstNames.Add("lblsta")
 
-        If strName.Contains(strTxt.ToLower) Then Return True Else Return False
+        If lstNames.Contains(strTxt.ToLower) Then Return True Else Return False
     End Function
 
     ''' <summary>
     ''' Restores the branch id saved at load and rereads the registers for it.
     ''' </summary>
     Private Sub NPdvNotasPdv_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        mStrSucursalId = intSucT
+        mStrSucursalId = strSucT
         Read_regs(CInt(mStrSucursalId))
     End Sub
 

@@ -35,7 +35,7 @@ Public Class NotasQuev3
 #End Region
 
 #Region "Form Level"
-    Private Sub NotasQue_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub NotasQuev3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ChkFilter.Checked = True
 
         For i = 0 To 9 Step 1
@@ -75,8 +75,7 @@ Public Class NotasQuev3
             ' The strings "True" and "False" are converted to Boolean here.
             ChkLocal.Checked = argument_str(3)
             ChkBK.Checked = argument_str(4)
-            Dim myDate As Date = Date.ParseExact(argument_str(5), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
-            DtpOrder.Value = myDate
+            DtpOrder.Value = Date.ParseExact(argument_str(5), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
         End If
 
         ' While bolEdit is True the grids are read-only, and the red button shows this state.
@@ -99,7 +98,7 @@ Public Class NotasQuev3
     ''' Removes the tmp folder under the current directory. Errors are ignored so that closing is
     ''' never blocked.
     ''' </summary>
-    Private Sub NotasQue_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub NotasQuev3_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             If Directory.Exists(CurDir() & "\tmp") Then
                 Directory.Delete(CurDir() & "\tmp", True)
@@ -110,8 +109,7 @@ Public Class NotasQuev3
     End Sub
 
     Public Sub GetCuentas(Optional ByVal bolTransOrd As Boolean = False)
-        Dim stpw As New Stopwatch
-        stpw = Stopwatch.StartNew()
+        Dim stpw As Stopwatch = Stopwatch.StartNew()
 
         GuardaSettingsDat()
 
@@ -184,9 +182,7 @@ Public Class NotasQuev3
 
         DgvOrder2.DataSource = Nothing
 
-        Dim strFiltro As String = String.Empty
-
-        strFiltro = "PLU like '9%'"
+        Dim strFiltro As String = "PLU like '9%'"
 
 
         ' PLUs starting with "9" are the rows that FillTotals leaves out of sales and that the
@@ -212,8 +208,7 @@ Public Class NotasQuev3
     End Sub
 
     Public Sub CargaOrderQuePosB(Optional intR As Integer = 0)
-        Dim stpw As New Stopwatch
-        stpw = Stopwatch.StartNew()
+        Dim stpw As Stopwatch = Stopwatch.StartNew()
         GuardaSettingsDat()
         bolReadOrder = False
         mBolCantNeg = ChkNoNeg.Checked
@@ -304,7 +299,7 @@ Public Class NotasQuev3
         orderfrm.Show()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCatPOSB.Click
+    Private Sub BtnCatPOSB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCatPOSB.Click
         Dim catpsb As New CatPOSB
         catpsb.ShowDialog()
     End Sub
@@ -969,13 +964,13 @@ Public Class NotasQuev3
         TxbQryRecs.Select(TxbQryRecs.Text.Length + 1, 1)
     End Sub
 
-    Private Sub DgvOrderCtas_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvOrder1.ColumnWidthChanged
+    Private Sub DgvOrder1_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvOrder1.ColumnWidthChanged
         ' Shows the column name and its new width, so the value can be copied into
         ' FormatoDgvOrder1.
-        Label2.Text = e.Column.Name.ToString & " - " & e.Column.Width.ToString
+        Label2.Text = e.Column.Name & " - " & e.Column.Width.ToString
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles BtnCuentas.Click
+    Private Sub BtnCuentas_Click(sender As Object, e As EventArgs) Handles BtnCuentas.Click
         GetCuentas()
     End Sub
 
@@ -983,12 +978,12 @@ Public Class NotasQuev3
         ReadPOSB("0")
     End Sub
 
-    Private Sub BtnTrans_Click(sender As Object, e As EventArgs) Handles BtnTransRecord.Click
+    Private Sub BtnTransRecord_Click(sender As Object, e As EventArgs) Handles BtnTransRecord.Click
         GetTransRecords()
     End Sub
 
 #Region "Settings"
-    Private Sub DgvOrderCtas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DgvOrder1.CellClick
+    Private Sub DgvOrder1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DgvOrder1.CellClick
 
     End Sub
 
@@ -1003,7 +998,7 @@ Public Class NotasQuev3
     End Sub
 #End Region
 
-    Private Sub BtnC_Click(sender As Object, e As EventArgs) Handles BtnOrderRecord.Click
+    Private Sub BtnOrderRecord_Click(sender As Object, e As EventArgs) Handles BtnOrderRecord.Click
         GetOrderRecords()
     End Sub
 
@@ -1070,16 +1065,15 @@ Public Class NotasQuev3
         TxbQryTrans.Select(TxbQryTrans.Text.Length + 1, 1)
     End Sub
 
-    Private Sub DgvOrderTrans_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvOrder2.ColumnWidthChanged
+    Private Sub DgvOrder2_ColumnWidthChanged(sender As Object, e As DataGridViewColumnEventArgs) Handles DgvOrder2.ColumnWidthChanged
         Label2.Text = e.Column.Name & " - " & e.Column.Width
     End Sub
 
     Private Sub BtnDGV1ToCSV_Click(sender As Object, e As EventArgs) Handles BtnDGV1ToCSV.Click
-        Dim dt As New DataTable
         ' TryCast gives Nothing when the grid holds a list of queue lines instead of a DataTable.
         ' The file goes to the current directory as DGV1.csv with a header row and comma
         ' separators.
-        dt = TryCast(DgvOrder1.DataSource, DataTable)
+        Dim dt As DataTable = TryCast(DgvOrder1.DataSource, DataTable)
 
         DataTable_To_Text(dt, CurDir() & "\DGV1.csv", True, ",")
     End Sub
@@ -1159,14 +1153,13 @@ Public Class NotasQuev3
     End Sub
 
     Private Sub BtnDGV2ToCSV_Click(sender As Object, e As EventArgs) Handles BtnDGV2ToCSV.Click
-        Dim dt As New DataTable
-        dt = TryCast(DgvOrder2.DataSource, DataTable)
+        Dim dt As DataTable = TryCast(DgvOrder2.DataSource, DataTable)
 
         DataTable_To_Text(dt, CurDir() & "\DGV2.csv", True, ",")
 
     End Sub
 
-    Private Sub Button4_Click_1(sender As Object, e As EventArgs) Handles BtnCancelaciones.Click
+    Private Sub BtnCancelaciones_Click(sender As Object, e As EventArgs) Handles BtnCancelaciones.Click
         GetVoidsRecs()
     End Sub
 
@@ -1205,7 +1198,7 @@ Public Class NotasQuev3
             Try
                 Dim arySettings As String() = File.ReadAllLines(strNQueDatFile)
                 If arySettings(0) = String.Empty Then
-                    arySettings(0) = Dns.GetHostName.ToString
+                    arySettings(0) = Dns.GetHostName()
                 End If
                 strServerName = arySettings(0)
                 ChkLocal.CheckState = CInt(arySettings(1))
@@ -1215,8 +1208,7 @@ Public Class NotasQuev3
                 ChkBK.CheckState = arySettings(3)
                 ' A date that does not match MMddyyyy throws, and the picker keeps its earlier
                 ' value.
-                Dim myDate As Date = Date.ParseExact(arySettings(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
-                DtpOrder.Value = myDate
+                DtpOrder.Value = Date.ParseExact(arySettings(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
 
                 Return True
 
@@ -1228,13 +1220,13 @@ Public Class NotasQuev3
             Try
                 ' A missing file is created with defaults (host name, unchecked, the selected
                 ' order, unchecked, today) and is then read back the same way.
-                Dim swLogTmp As New StreamWriter(strNQueDatFile, False)
-                swLogTmp.WriteLine(Dns.GetHostName())
-                swLogTmp.WriteLine("0")
-                swLogTmp.WriteLine(CboOrder.Text)
-                swLogTmp.WriteLine("0")
-                swLogTmp.WriteLine(Date.Now.ToString("MMddyyyy"))
-                swLogTmp.Close()
+                Dim swSettings As New StreamWriter(strNQueDatFile, False)
+                swSettings.WriteLine(Dns.GetHostName())
+                swSettings.WriteLine("0")
+                swSettings.WriteLine(CboOrder.Text)
+                swSettings.WriteLine("0")
+                swSettings.WriteLine(Date.Now.ToString("MMddyyyy"))
+                swSettings.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Return False
@@ -1243,14 +1235,13 @@ Public Class NotasQuev3
             Try
                 Dim arySettings As String() = File.ReadAllLines(strNQueDatFile)
                 If arySettings(0) = String.Empty Then
-                    arySettings(0) = Dns.GetHostName.ToString
+                    arySettings(0) = Dns.GetHostName()
                 End If
                 strServerName = arySettings(0)
                 ChkLocal.CheckState = CInt(arySettings(1))
                 CboOrder.Text = arySettings(2)
                 ChkBK.CheckState = arySettings(3)
-                Dim myDate As Date = Date.ParseExact(arySettings(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
-                DtpOrder.Value = myDate
+                DtpOrder.Value = Date.ParseExact(arySettings(4), "MMddyyyy", System.Globalization.CultureInfo.InvariantCulture)
 
                 Return True
 
@@ -1267,13 +1258,13 @@ Public Class NotasQuev3
     ''' </summary>
     Public Sub GuardaSettingsDat()
         Try
-            Dim swLogTmp = New StreamWriter(strNQueDatFile, False)
-            swLogTmp.WriteLine(strServerName)
-            swLogTmp.WriteLine(CInt(ChkLocal.CheckState))
-            swLogTmp.WriteLine(CboOrder.Text)
-            swLogTmp.WriteLine(CInt(ChkBK.CheckState))
-            swLogTmp.WriteLine(DtpOrder.Value.ToString("MMddyyyy"))
-            swLogTmp.Close()
+            Dim swSettings = New StreamWriter(strNQueDatFile, False)
+            swSettings.WriteLine(strServerName)
+            swSettings.WriteLine(CInt(ChkLocal.CheckState))
+            swSettings.WriteLine(CboOrder.Text)
+            swSettings.WriteLine(CInt(ChkBK.CheckState))
+            swSettings.WriteLine(DtpOrder.Value.ToString("MMddyyyy"))
+            swSettings.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -1299,26 +1290,26 @@ Public Class NotasQuev3
 
         '### Totales
         'TOTAL CERRADO
-        Dim dec1 As Decimal
+        Dim decTotCerrado As Decimal
         ' dec4 is reused for Cambio, then Cobrado, then Venta Total. Each label must be written
         ' before dec4 is assigned again.
-        Dim dec2, dec3, dec4 As Decimal
+        Dim decIvaCerrado, dec4 As Decimal
 
 
         With dtTmp3
             Dim sum1 = .Compute("Sum(Charges)", Nothing)
             If IsDBNull(sum1) Then
-                dec1 = 0
+                decTotCerrado = 0
             Else
-                dec1 = CDec(sum1)
+                decTotCerrado = CDec(sum1)
             End If
-            LblOrdTotalCerrado.Text = "Total Cerrado: " & dec1.ToString("#,##0.00").PadLeft(12, " "c)
+            LblOrdTotalCerrado.Text = "Total Cerrado: " & decTotCerrado.ToString("#,##0.00").PadLeft(12, " "c)
 
             sum1 = .Compute("Sum(Tax)", Nothing)
             If IsDBNull(sum1) Then
-                dec2 = 0
+                decIvaCerrado = 0
             Else
-                dec2 = CDec(sum1)
+                decIvaCerrado = CDec(sum1)
             End If
 
             sum1 = .Compute("Sum(Change)", Nothing)
@@ -1339,8 +1330,8 @@ Public Class NotasQuev3
         End With
         '##########################
         'TOTAL ABIERTO
-        Dim aTotal As Decimal
-        Dim vTotal As Decimal
+        Dim decTotAbierto As Decimal
+        Dim decIvaAbierto As Decimal
 
         ' Venta Total counts only transaction lines with St exactly "1" that are not voided and
         ' whose PLU does not start with "9". It ignores order status. When no line matches,
@@ -1380,35 +1371,35 @@ Public Class NotasQuev3
                 Else
 
                     If Not row2("PLU").ToString.StartsWith("9") Then
-                        aTotal = aTotal + row2("Amount")
+                        decTotAbierto = decTotAbierto + row2("Amount")
 
-                        Dim VOVNum As Decimal
-                        Dim ITax As Decimal
+                        Dim decTasaIva As Decimal
+                        Dim decIvaLinea As Decimal
 
                         ' A TaxCode missing from idxTax adds no tax for that line, but its Amount
                         ' still counts in the open total.
                         If idxTax.TryGetValue(row2("TaxCode"), rwPlu) Then
-                            VOVNum = rwPlu(1)
+                            decTasaIva = rwPlu(1)
                         Else
-                            VOVNum = 0
+                            decTasaIva = 0
                         End If
 
                         ' The rate from idxTax is a percentage, so an Amount of 250.00 with a rate
                         ' of 10 gives 25.00. Tax is summed at full Decimal precision and is
                         ' rounded only when displayed.
-                        ITax = row2("Amount") * (VOVNum / 100)
+                        decIvaLinea = row2("Amount") * (decTasaIva / 100)
 
-                        vTotal = vTotal + ITax
+                        decIvaAbierto = decIvaAbierto + decIvaLinea
                     End If
                 End If
             Next
         Next
 
-        LblOrdTotalAbierto.Text = "Total Abierto: " & aTotal.ToString("#,##0.00").PadLeft(12, " "c)
+        LblOrdTotalAbierto.Text = "Total Abierto: " & decTotAbierto.ToString("#,##0.00").PadLeft(12, " "c)
 
         ' The IVA shown is the tax of the closed orders plus the tax worked out above for the open
         ' orders.
-        LblOrdTotalIva.Text = "IVA: " & (dec2 + vTotal).ToString("#,##0.00").PadLeft(12, " "c)
+        LblOrdTotalIva.Text = "IVA: " & (decIvaCerrado + decIvaAbierto).ToString("#,##0.00").PadLeft(12, " "c)
         '###
 
         LblAutoCloseDate.Text = mAutoCloseDate
@@ -1501,8 +1492,7 @@ Public Class NotasQuev3
     End Sub
 
     Private Sub BtnCompRecs_Click(sender As Object, e As EventArgs) Handles BtnCompRecs.Click
-        Dim dt As New DataTable
-        dt = TryCast(DgvOrder1.DataSource, DataTable)
+        Dim dt As DataTable = TryCast(DgvOrder1.DataSource, DataTable)
         Try
             ' Runs over whatever DataTable the grid currently shows, so it follows the last query.
             ' The expression must be an aggregate such as Sum(Amount), and only the expression has
@@ -1522,8 +1512,7 @@ Public Class NotasQuev3
     End Sub
 
     Private Sub BtnCompTrans_Click(sender As Object, e As EventArgs) Handles BtnCompTrans.Click
-        Dim dt As New DataTable
-        dt = TryCast(DgvOrder2.DataSource, DataTable)
+        Dim dt As DataTable = TryCast(DgvOrder2.DataSource, DataTable)
 
         Try
             objDec = dt.Compute(TxbCompTrans.Text.Trim.Replace("""", "'"), TxbCompFiltTrans.Text.Trim)
@@ -1672,7 +1661,7 @@ Public Class NotasQuev3
 
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles ChkFix97.CheckedChanged
+    Private Sub ChkFix97_CheckedChanged(sender As Object, e As EventArgs) Handles ChkFix97.CheckedChanged
         mBol97 = ChkFix97.Checked
     End Sub
 End Class

@@ -98,7 +98,7 @@ Public Module VarSubsFuncsPdv
 
     ''' <summary>
     ''' Backs up BDPdv to mStrSierraBDBakPath\BDPdv_<yyyyMMdd>.bak and, with bolRestore, restores it as
-    ''' mStrSQLPdvDb. Restore takes the database name from the file name up to its first "_".
+    ''' mStrSQLPdvDb.
     ''' </summary>
     Public Function DbBackup(bolRestore As Boolean, intOpt As Integer) As Boolean
         Dim strFile As String = mStrSierraBDBakPath & "BDPdv_" & Date.Today.ToString("yyyyMMdd") & ".bak"
